@@ -750,4 +750,38 @@ EH:
         Resume Next
     End Function
 
+    ''' <summary>
+    ''' A new unique name for a recording stored on the server.
+    ''' </summary>
+    Public Function GetRemoteFileName() As String
+        Return System.Guid.NewGuid().ToString() & ".wav"
+    End Function
+
+    ''' <summary>
+    ''' Stores the WAV file's bytes on the server under strRemoteFileName, as a bound binary value.
+    ''' Returns False after logging the error when the file cannot be read or the insert fails.
+    ''' </summary>
+    Public Function UploadWAVFile(ByVal strLocalPath As String, ByVal strRemoteFileName As String) As Boolean
+        Dim rscommand As New OdbcCommand
+        Dim bytWAV() As Byte
+        Try
+            bytWAV = System.IO.File.ReadAllBytes(strLocalPath)
+            rscommand.Connection = frmRemoteLogin.OdbcConnection1
+            rscommand.CommandType = CommandType.Text
+            rscommand.CommandText = "INSERT INTO tbl_StreamFile (FileName, Data) VALUES (?, ?)"
+            rscommand.Parameters.AddWithValue("pFileName", strRemoteFileName)
+            rscommand.Parameters.Add("pData", OdbcType.VarBinary, bytWAV.Length).Value = bytWAV
+            rscommand.ExecuteNonQuery()
+        Catch ex As Exception
+            If Debugger.IsAttached Then
+                Debugger.Break()
+            End If
+            MyLog("(error) in UploadWAVFile on modDBFunctions:" & ex.Message, True, True, False, False, False)
+            Return False
+        Finally
+            rscommand.Dispose()
+        End Try
+        Return True
+    End Function
+
 End Module

@@ -2,7 +2,7 @@ Option Strict On
 Option Explicit On
 
 Imports DAO
-Imports System.Data.OleDb
+Imports Jet.OleDb
 Imports System.Reflection
 
 Module modMDBSettings
