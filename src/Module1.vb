@@ -31,7 +31,7 @@ Module Module1
 
         strLocalHelpFile = My.Application.Info.DirectoryPath + "\Help\CUEImport.htm"
         If System.IO.File.Exists(strLocalHelpFile) Then
-            System.Diagnostics.Process.Start(strLocalHelpFile)
+            System.Diagnostics.Process.Start("explorer.exe", """" & strLocalHelpFile & """")
         Else
             MsgBox("Help file not found under install directory")
         End If

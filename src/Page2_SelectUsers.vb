@@ -839,6 +839,7 @@ ERR_HANDLER:
                             MsgBox("Failed to write line to CSV output file.  Line=" & strLine & vbCr & vbLf & "File name=" & BadRowFilePath & vbCr & vbLf & "Error=" & exc.ToString)
                             Exit Do
                         End Try
+                        lineNo = lineNo + 1
                         Continue Do
                     Else
                         ra = Nothing

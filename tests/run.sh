@@ -1,0 +1,34 @@
+#!/usr/bin/env bash
+# Builds the program and its tests, starts the stand-in server, and runs the tests under Mono on
+# Xvfb. Ends with a line "N passed, N failed". Run as root on Debian 12 (stubs/install.sh
+# installs what is missing).
+set -euo pipefail
+top="$(cd "$(dirname "${BASH_SOURCE[0]}")/.." && pwd)"
+cd "$top"
+
+bash stubs/install.sh
+bash stubs/Informix/setup.sh >/dev/null
+dotnet build tests/CUEImport.Tests/CUEImport.Tests.vbproj -nologo -v q -clp:ErrorsOnly
+
+if [ -z "${DISPLAY:-}" ]; then
+  Xvfb :91 -screen 0 1280x1024x24 >/dev/null 2>&1 &
+  xvfb=$!
+  trap 'kill $xvfb 2>/dev/null || true' EXIT
+  export DISPLAY=:91
+  sleep 1
+fi
+
+runner=$(ls -d "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
+out=tests/CUEImport.Tests/bin/Debug/net48
+rm -f "${TMPDIR:-/tmp}/cueimport-viewer.log"
+set +e
+PATH="$top/tests/bin:$PATH" MONO_IOMAP=all mono "$runner" "$out/CUEImport.Tests.dll" -parallel none -noshadow "$@" | tee /tmp/cueimport-tests.log
+status=${PIPESTATUS[0]}
+set -e
+summary=$(grep -E "Total: [0-9]+" /tmp/cueimport-tests.log | tail -1)
+total=$(echo "$summary" | sed -E 's/.*Total: ([0-9]+).*/\1/')
+failed=$(echo "$summary" | sed -E 's/.*Failed: ([0-9]+).*/\1/')
+errors=$(echo "$summary" | sed -E 's/.*Errors: ([0-9]+).*/\1/')
+skipped=$(echo "$summary" | sed -E 's/.*Skipped: ([0-9]+).*/\1/')
+echo "$((total - failed - skipped)) passed, $((failed + errors)) failed"
+exit "$status"
