@@ -59,7 +59,7 @@ ErrHandler:
         StopLogging()
 
         If MsgBox("Import complete.  " & lErrorCount.ToString & " error(s) and " & lWarningCount.ToString & " warnings encountered.  View log file now?", MsgBoxStyle.YesNo, "Import Complete") = MsgBoxResult.Yes Then
-            System.Diagnostics.Process.Start("notepad.exe", strCurrentLogFileName)
+            System.Diagnostics.Process.Start("notepad.exe", """" & strCurrentLogFileName & """")
         End If
 
         Exit Sub

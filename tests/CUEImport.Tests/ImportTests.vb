@@ -30,8 +30,10 @@ Public Class ImportTests
                 Answers.Enqueue(DialogResult.Yes)
                 oPage.buttonGO.Enabled = True
                 oPage.buttonGO.PerformClick()
+                ' The refused call is logged once where it runs and once as the failed create.
+                Assert.Contains("(error) StoredProc returned error on execute: ", oPage.textProgress.Text)
                 Assert.Contains("(error) User create failed in AddUsers on Page4_Execute:", oPage.textProgress.Text)
-                Assert.StartsWith("Import complete.  1 error(s)", LastMessage())
+                Assert.StartsWith("Import complete.  2 error(s)", LastMessage())
                 WaitFor(Function() ViewerLog().Length > iStart)
                 Assert.Equal("notepad.exe " & strCurrentLogFileName, ViewerLog().Substring(iStart).Trim())
                 oPage.buttonPrevious.PerformClick()

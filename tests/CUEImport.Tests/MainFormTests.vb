@@ -92,7 +92,7 @@ Public Class MainFormTests
         ' request for it there, as the README's start command does.
         Dim oListener As New HttpListener
         Dim iPort As Integer = New Random().Next(20000, 40000)
-        oListener.Prefixes.Add("http://127.0.0.1:" & iPort & "/")
+        oListener.Prefixes.Add("http://*:" & iPort & "/")
         oListener.Start()
         Dim strPage As String = ""
         Dim oServe As Action = Sub()

@@ -69,9 +69,10 @@ Public Class SearchTests
                 End With
 
                 With Forms.frmSearchForSwitch
+                    ' Xvfb has no window manager to activate the shown dialog, so the test does.
                     .Show()
-                    .Activate()
-                    WaitFor(Function() .gridSwitch.Rows.Count > 0)
+                    GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Forms.frmSearchForSwitch, {EventArgs.Empty})
+                    Assert.True(.gridSwitch.Rows.Count > 0)
                     Pick(.gridSwitch, "DisplayName", "PhoneSystem")
                     .buttonOK.PerformClick()
                     Assert.False(.bCancelHit)

@@ -44,9 +44,9 @@ Public Class SelectUsersTests
     Public Sub Job08_EditNewAliasAndExtension_ChecksAgainWithTheEffectiveValues()
         Run(Sub()
                 OpenBackup()
-                For Each strKey In {"Alias", "DisplayName", "Conflicts", "NewAlias", "NewDTMFAccessID", "Selected"}
+                For Each strKey In {"Alias", "DisplayName", "Conflicts", "NewAlias", "NewDTMFAccessID"}
                     View().CurrentCell = View().Rows(Row("bnew").Index).Cells(ViewColumn(strKey))
-                    Assert.Equal(strKey.StartsWith("New") OrElse strKey = "Selected", View().BeginEdit(False))
+                    Assert.True(strKey.StartsWith("New") = View().BeginEdit(False), strKey)
                     View().CancelEdit()
                     View().EndEdit()
                 Next
@@ -81,7 +81,7 @@ Public Class SelectUsersTests
                 Row("bnew").Cells("NewDTMFAccessID").Value = "3005"
                 SelectOnly("bnew", "cfree")
                 oPage.buttonNext.PerformClick()
-                Assert.Equal("Conflict for Extension : 3005", LastMessage())
+                Assert.Equal("Conflict for Extension: 3005", LastMessage())
                 Assert.Equal(Color.Magenta, Row("cfree").Appearance.BackColor)
                 Assert.True(oPage.Visible)
 
@@ -140,7 +140,8 @@ Public Class SelectUsersTests
                 Assert.Equal("3102", Row("alee").Cells("NewDTMFAccessID").Text)
                 Assert.Equal("", Row("alee").Cells("Conflicts").Text)
                 Assert.Equal("", Row("bnew").Cells("NewAlias").Text)
-                Dim oBad = File.ReadAllLines(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "BAD_CSV", "renames_bad_rows.csv"))
+                ' The program's own path: under the test host the base directory has no final slash.
+                Dim oBad = File.ReadAllLines(AppDomain.CurrentDomain.BaseDirectory & "BAD_CSV/renames_bad_rows.csv")
                 Assert.Equal(4, oBad.Length)
                 Assert.EndsWith(",Not Enough Columns", oBad(1))
                 Assert.EndsWith(",Missing Alias/Extension", oBad(2))

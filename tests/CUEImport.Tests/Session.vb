@@ -36,7 +36,7 @@ Public Module Session
         If Forms.frmRemoteLogin.OdbcConnection1.State = ConnectionState.Open Then Exit Sub
         FillLogin(Host, Port, User, Password)
         Forms.frmRemoteLogin.buttonOK.PerformClick()
-        WaitFor(Function() Forms.frmRemoteLogin.buttonOK.Enabled OrElse Forms.Page1_MainForm.Visible)
+        WaitFor(Function() Forms.frmRemoteLogin.buttonOK.Enabled OrElse Not Forms.frmRemoteLogin.Visible)
         Assert.True(Forms.Page1_MainForm.Visible, "login failed: " & LastMessage())
     End Sub
 
