@@ -22,7 +22,7 @@ runner=$(ls -d "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2
 out=tests/CUEImport.Tests/bin/Debug/net48
 rm -f "${TMPDIR:-/tmp}/cueimport-viewer.log"
 set +e
-PATH="$top/tests/bin:$PATH" MONO_IOMAP=all mono "$runner" "$out/CUEImport.Tests.dll" -parallel none -noshadow "$@" | tee /tmp/cueimport-tests.log
+PATH="$top/tests/host:$PATH" MONO_IOMAP=all mono "$runner" "$out/CUEImport.Tests.dll" -parallel none -noshadow "$@" | tee /tmp/cueimport-tests.log
 status=${PIPESTATUS[0]}
 set -e
 summary=$(grep -E "Total: [0-9]+" /tmp/cueimport-tests.log | tail -1)

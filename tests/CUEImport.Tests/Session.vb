@@ -79,7 +79,7 @@ Public Module Session
         End Using
     End Function
 
-    ''' <summary>Lines the host-program stand-ins of tests/bin wrote (notepad.exe, explorer.exe).</summary>
+    ''' <summary>Lines the host-program stand-ins of tests/host wrote (notepad.exe, explorer.exe).</summary>
     Public Function ViewerLog() As String
         Dim strLog As String = Path.Combine(Path.GetTempPath(), "cueimport-viewer.log")
         If Not File.Exists(strLog) Then Return ""
