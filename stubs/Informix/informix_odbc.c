@@ -6,9 +6,9 @@
  *
  * This shared library is linked against PostgreSQL's psqlODBC (psqlodbcw.so, with an rpath to
  * its folder), so unixODBC resolves every ODBC entry point it does not define to psqlODBC.
- * It defines only:
+ * It defines only these (Mono calls the W entry points):
  *
- *   SQLDriverConnectW / SQLDriverConnect
+ *   SQLDriverConnectW
  *       Translates the Informix connection string: Host -> Servername, Service -> Port;
  *       Database, UID, PWD pass; Server, Protocol, DB_LOCALE, CLIENT_LOCALE, Driver are dropped;
  *       any other key passes unchanged; ByteaAsLongVarBinary=1 is added (bytea <-> binary).
@@ -18,13 +18,13 @@
  *         -27001  login refused (password authentication failed)
  *         -329    database not found
  *       (the message text stays psqlODBC's, prefixed with the Informix code).
- *   SQLGetDiagRecW / SQLGetDiagRec / SQLGetDiagFieldW / SQLGetDiagField
+ *   SQLGetDiagRecW / SQLGetDiagFieldW
  *       Pass through, but substitute the native error (and message prefix) above for a
  *       connection whose connect failed. psqlODBC exports no SQLError/SQLErrorW, so unixODBC
  *       (and Mono's OdbcException, via the driver manager) always come through these.
  *   SQLFreeHandle
  *       Forgets that substitution when the connection handle is freed.
- *   SQLExecDirectW / SQLExecDirect / SQLPrepareW / SQLPrepare
+ *   SQLExecDirectW / SQLPrepareW
  *       Rewrite  execute procedure NAME ( p1=v1, p2=v2, ... )
  *       to       SELECT * FROM NAME(p1 => v1, p2 => v2, ...)
  *       with ?::lvarchar -> ?::text and ::datetime year to fraction[(n)] -> ::timestamp in the
@@ -62,8 +62,6 @@ _Static_assert(sizeof(SQLWCHAR) == 2, "unixODBC SQLWCHAR must be 2 bytes (UTF-16
 
 typedef SQLRETURN (*pDriverConnectW)(SQLHDBC, SQLHWND, SQLWCHAR *, SQLSMALLINT, SQLWCHAR *,
                                      SQLSMALLINT, SQLSMALLINT *, SQLUSMALLINT);
-typedef SQLRETURN (*pDriverConnectA)(SQLHDBC, SQLHWND, SQLCHAR *, SQLSMALLINT, SQLCHAR *,
-                                     SQLSMALLINT, SQLSMALLINT *, SQLUSMALLINT);
 typedef SQLRETURN (*pGetDiagRecW)(SQLSMALLINT, SQLHANDLE, SQLSMALLINT, SQLWCHAR *, SQLINTEGER *,
                                   SQLWCHAR *, SQLSMALLINT, SQLSMALLINT *);
 typedef SQLRETURN (*pGetDiagRecA)(SQLSMALLINT, SQLHANDLE, SQLSMALLINT, SQLCHAR *, SQLINTEGER *,
@@ -72,18 +70,14 @@ typedef SQLRETURN (*pGetDiagField)(SQLSMALLINT, SQLHANDLE, SQLSMALLINT, SQLSMALL
                                    SQLSMALLINT, SQLSMALLINT *);
 typedef SQLRETURN (*pFreeHandle)(SQLSMALLINT, SQLHANDLE);
 typedef SQLRETURN (*pStmtW)(SQLHSTMT, SQLWCHAR *, SQLINTEGER);
-typedef SQLRETURN (*pStmtA)(SQLHSTMT, SQLCHAR *, SQLINTEGER);
 
 static struct {
     pDriverConnectW DriverConnectW;
-    pDriverConnectA DriverConnect;
     pGetDiagRecW GetDiagRecW;
     pGetDiagRecA GetDiagRec;
     pGetDiagField GetDiagFieldW;
-    pGetDiagField GetDiagField;
     pFreeHandle FreeHandle;
     pStmtW ExecDirectW, PrepareW;
-    pStmtA ExecDirect, Prepare;
 } real;
 
 static pthread_once_t real_once = PTHREAD_ONCE_INIT;
@@ -101,16 +95,12 @@ static void load_real(void)
     }
 #define LOAD(field, name) real.field = (void *)dlsym(h, name)
     LOAD(DriverConnectW, "SQLDriverConnectW");
-    LOAD(DriverConnect, "SQLDriverConnect");
     LOAD(GetDiagRecW, "SQLGetDiagRecW");
     LOAD(GetDiagRec, "SQLGetDiagRec");
     LOAD(GetDiagFieldW, "SQLGetDiagFieldW");
-    LOAD(GetDiagField, "SQLGetDiagField");
     LOAD(FreeHandle, "SQLFreeHandle");
     LOAD(ExecDirectW, "SQLExecDirectW");
     LOAD(PrepareW, "SQLPrepareW");
-    LOAD(ExecDirect, "SQLExecDirect");
-    LOAD(Prepare, "SQLPrepare");
 #undef LOAD
 }
 
@@ -409,30 +399,7 @@ static const char *code_text(SQLINTEGER native)
     }
 }
 
-/* Put prefix + original message into an ANSI buffer, as a driver would. */
-static void rewrite_msg_a(SQLINTEGER native, SQLCHAR *msg, SQLSMALLINT max, SQLSMALLINT *len,
-                          SQLRETURN *ret)
-{
-    const char *pre = code_text(native);
-    if (!*pre || !msg || max <= 0) {
-        if (len && *pre) *len = (SQLSMALLINT)(*len + strlen(pre));
-        return;
-    }
-    size_t plen = strlen(pre), olen = strlen((char *)msg);
-    char *tmp = malloc(plen + olen + 1);
-    if (!tmp) return;
-    memcpy(tmp, pre, plen);
-    memcpy(tmp + plen, msg, olen + 1);
-    size_t total = plen + olen;
-    size_t cp = total < (size_t)(max - 1) ? total : (size_t)(max - 1);
-    memcpy(msg, tmp, cp);
-    msg[cp] = 0;
-    if (len) *len = (SQLSMALLINT)total;
-    if (total > cp && *ret == SQL_SUCCESS) *ret = SQL_SUCCESS_WITH_INFO;
-    free(tmp);
-}
-
-/* Same for a wide buffer; max is in SQLWCHARs. */
+/* Put prefix + original message into the wide buffer, as a driver would; max is in SQLWCHARs. */
 static void rewrite_msg_w(SQLINTEGER native, SQLWCHAR *msg, SQLSMALLINT max, SQLSMALLINT *len,
                           SQLRETURN *ret)
 {
@@ -475,24 +442,6 @@ EXPORT SQLRETURN SQL_API SQLDriverConnectW(SQLHDBC hdbc, SQLHWND hwnd, SQLWCHAR 
     return r;
 }
 
-EXPORT SQLRETURN SQL_API SQLDriverConnect(SQLHDBC hdbc, SQLHWND hwnd, SQLCHAR *in,
-                                          SQLSMALLINT inlen, SQLCHAR *out, SQLSMALLINT outmax,
-                                          SQLSMALLINT *outlen, SQLUSMALLINT completion)
-{
-    if (!REAL(DriverConnect)) return SQL_ERROR;
-    ov_clear(hdbc);
-    char *u8 = (inlen == SQL_NTS || inlen < 0) ? strdup(in ? (char *)in : "")
-                                               : strndup((char *)in, (size_t)inlen);
-    char *pg = translate_connstr(u8);
-    SQLRETURN r = real.DriverConnect(hdbc, hwnd, (SQLCHAR *)pg, SQL_NTS, out, outmax, outlen,
-                                     completion);
-    TRACE("SQLDriverConnect -> %d\n", r);
-    if (!SQL_SUCCEEDED(r) && r != SQL_NO_DATA) classify_connect_failure(hdbc);
-    free(pg);
-    free(u8);
-    return r;
-}
-
 EXPORT SQLRETURN SQL_API SQLGetDiagRecW(SQLSMALLINT type, SQLHANDLE h, SQLSMALLINT rec,
                                         SQLWCHAR *state, SQLINTEGER *native, SQLWCHAR *msg,
                                         SQLSMALLINT max, SQLSMALLINT *len)
@@ -505,21 +454,6 @@ EXPORT SQLRETURN SQL_API SQLGetDiagRecW(SQLSMALLINT type, SQLHANDLE h, SQLSMALLI
         rewrite_msg_w(code, msg, max, len, &r);
     }
     TRACE("SQLGetDiagRecW(type=%d, rec=%d) -> %d, native=%d\n", type, rec, r, native ? (int)*native : 0);
-    return r;
-}
-
-EXPORT SQLRETURN SQL_API SQLGetDiagRec(SQLSMALLINT type, SQLHANDLE h, SQLSMALLINT rec,
-                                       SQLCHAR *state, SQLINTEGER *native, SQLCHAR *msg,
-                                       SQLSMALLINT max, SQLSMALLINT *len)
-{
-    if (!REAL(GetDiagRec)) return SQL_ERROR;
-    SQLRETURN r = real.GetDiagRec(type, h, rec, state, native, msg, max, len);
-    SQLINTEGER code;
-    if (SQL_SUCCEEDED(r) && ov_get(type, h, &code)) {
-        if (native) *native = code;
-        rewrite_msg_a(code, msg, max, len, &r);
-    }
-    TRACE("SQLGetDiagRec(type=%d, rec=%d) -> %d, native=%d\n", type, rec, r, native ? (int)*native : 0);
     return r;
 }
 
@@ -539,17 +473,6 @@ EXPORT SQLRETURN SQL_API SQLGetDiagFieldW(SQLSMALLINT type, SQLHANDLE h, SQLSMAL
     SQLRETURN r = real.GetDiagFieldW(type, h, rec, id, info, max, len);
     diagfield_fix(type, h, rec, id, info, r);
     TRACE("SQLGetDiagFieldW(type=%d, rec=%d, id=%d) -> %d\n", type, rec, id, r);
-    return r;
-}
-
-EXPORT SQLRETURN SQL_API SQLGetDiagField(SQLSMALLINT type, SQLHANDLE h, SQLSMALLINT rec,
-                                         SQLSMALLINT id, SQLPOINTER info, SQLSMALLINT max,
-                                         SQLSMALLINT *len)
-{
-    if (!REAL(GetDiagField)) return SQL_ERROR;
-    SQLRETURN r = real.GetDiagField(type, h, rec, id, info, max, len);
-    diagfield_fix(type, h, rec, id, info, r);
-    TRACE("SQLGetDiagField(type=%d, rec=%d, id=%d) -> %d\n", type, rec, id, r);
     return r;
 }
 
@@ -729,24 +652,6 @@ static SQLRETURN stmt_w(const char *api, pStmtW fn, SQLHSTMT h, SQLWCHAR *text, 
     return r;
 }
 
-static SQLRETURN stmt_a(const char *api, pStmtA fn, SQLHSTMT h, SQLCHAR *text, SQLINTEGER len)
-{
-    if (!fn) return SQL_ERROR;
-    if (!text) return fn(h, text, len);
-    char *s = (len == SQL_NTS || len < 0) ? strdup((char *)text) : strndup((char *)text, (size_t)len);
-    char *t = translate_sql(s);
-    SQLRETURN r;
-    if (t) {
-        TRACE("%s: %s\n  -> %s\n", api, s, t);
-        r = fn(h, (SQLCHAR *)t, SQL_NTS);
-        free(t);
-    } else {
-        r = fn(h, text, len);
-    }
-    free(s);
-    return r;
-}
-
 EXPORT SQLRETURN SQL_API SQLExecDirectW(SQLHSTMT h, SQLWCHAR *text, SQLINTEGER len)
 {
     return stmt_w("SQLExecDirectW", REAL(ExecDirectW), h, text, len);
@@ -756,29 +661,3 @@ EXPORT SQLRETURN SQL_API SQLPrepareW(SQLHSTMT h, SQLWCHAR *text, SQLINTEGER len)
 {
     return stmt_w("SQLPrepareW", REAL(PrepareW), h, text, len);
 }
-
-EXPORT SQLRETURN SQL_API SQLExecDirect(SQLHSTMT h, SQLCHAR *text, SQLINTEGER len)
-{
-    return stmt_a("SQLExecDirect", REAL(ExecDirect), h, text, len);
-}
-
-EXPORT SQLRETURN SQL_API SQLPrepare(SQLHSTMT h, SQLCHAR *text, SQLINTEGER len)
-{
-    return stmt_a("SQLPrepare", REAL(Prepare), h, text, len);
-}
-
-#ifdef INFORMIX_STUB_SELFTEST
-/* gcc -DINFORMIX_STUB_SELFTEST ... -o selftest && ./selftest  : prints the translations */
-int main(int argc, char **argv)
-{
-    for (int i = 1; i < argc; i++) {
-        char *t = translate_sql(argv[i]);
-        printf("%s\n  -> %s\n", argv[i], t ? t : "(unchanged)");
-        free(t);
-        t = translate_connstr(argv[i]);
-        printf("  connstr -> %s\n", t);
-        free(t);
-    }
-    return 0;
-}
-#endif
