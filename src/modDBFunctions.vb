@@ -173,6 +173,8 @@ EH:
             Debugger.Break()
         End If
         MyLog("(error) in [AddCommandParam] on [modDBFunctions]:" & Err.Description, True, True, False, False, True)
+        ' A date that can't be read is left out of the call rather than sent as year 1.
+        If enumType = OdbcType.DateTime Then Exit Sub
         Resume Next
     End Sub
 
@@ -246,8 +248,7 @@ EH:
         Else
             MyLog(strErrMsg, True, True, False, False, False)
             strError = strErrMsg
-            ' GoTo EH skips reading the result and goes straight to cleanup. Close on a reader
-            ' that was never opened throws, and the Try below catches that.
+            ' GoTo EH skips reading the result and goes straight to cleanup.
             GoTo EH
         End If
 
@@ -264,9 +265,11 @@ EH:
                 bRet = False
                 GoTo EH
             End Try
-            rsDB.Read()
-            ' With no column name the first column of the single returned row is used.
-            If Len(strObjectIDColumnName) = 0 Then
+            If Not rsDB.Read() Then
+                ' The procedure completed but returned no row.
+                strError = "No ObjectID returned"
+            ElseIf Len(strObjectIDColumnName) = 0 Then
+                ' With no column name the first column of the single returned row is used.
                 strObjectIDReturn = rsDB(0).ToString
             Else
                 strObjectIDReturn = rsDB(strObjectIDColumnName).ToString
@@ -275,7 +278,7 @@ EH:
 
 EH:
         Try
-            rsDB.Close()
+            If rsDB IsNot Nothing Then rsDB.Close()
             rsDB = Nothing
             rscommand.Dispose()
             rscommand = Nothing
@@ -374,7 +377,7 @@ EH:
         Dim strReturn As String = ""
         rscommand.Connection = frmRemoteLogin.OdbcConnection1
         rscommand.CommandType = CommandType.Text
-        rscommand.CommandText = "SELECT DTMFAccessID from vw_DTMFAccessID WHERE Parent_ContactObjectID=? or Parent_DistributionListObjectID=? or Parent_GlobalUserObjectID=? AND IDIndex=0"
+        rscommand.CommandText = "SELECT DTMFAccessID from vw_DTMFAccessID WHERE (Parent_ContactObjectID=? or Parent_DistributionListObjectID=? or Parent_GlobalUserObjectID=?) AND IDIndex=0"
         ' The three ? markers are bound by position to the same ID. The parameter names are not
         ' matched to anything.
         rscommand.Parameters.AddWithValue("pContactObjectID", strParentObjectID)
@@ -705,6 +708,7 @@ EH:
                 Debugger.Break()
             End If
             MyLog("(error)  No subscriber templates found defined on the Connection server - this is invalid", True, True, False, False, True)
+            rsDB.Close()
             Exit Sub
         End If
         Do While rsDB.Read()
@@ -713,6 +717,7 @@ EH:
             ConnObj = New CUEImport.Module1.ConnectionObject(rsDB("DisplayName").ToString, -1, rsDB("ObjectID").ToString)
             objComboList.Items.Add(ConnObj)
         Loop
+        rsDB.Close()
         On Error GoTo 0
         Exit Sub
 EH:

@@ -125,7 +125,7 @@ L0:
 
 
             If Len(Page4_Execute.textProgress.Text) > 20000 Then
-                Page4_Execute.textProgress.Select(1, 12000)
+                Page4_Execute.textProgress.Select(0, 12000)
                 Page4_Execute.textProgress.SelectedText = ""
             End If
 

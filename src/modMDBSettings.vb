@@ -47,6 +47,8 @@ Module modMDBSettings
             End If
 
             'at this point we found the table with no windowsloginname field.  Get rid of it and try again.
+            'DAO could not open the file at all: keep the user's settings rather than delete them.
+            If myServerDatabase Is Nothing Then Exit Function
             myServerDatabase.Close()
             oSettingsMDBConnection.Close()
             oSettingsMDBConnection.Dispose()
@@ -186,6 +188,8 @@ L0:
             myOleDbDataReader.Read()
             strLoginName = myOleDbDataReader("LoginName").ToString
             strPassword = myTripleDES.Decrypt(CType(myOleDbDataReader("PWHash"), Byte()))
+            'a password that can't be decrypted (another user's or a corrupt hash) is no saved login
+            If strPassword Is Nothing Then GetServerLoginInfo = False
             lPort = CInt(myOleDbDataReader("Port").ToString)
         End If
         myOleDbDataReader.Close()
@@ -230,7 +234,8 @@ End Module
 'below class for the encryption of the password 
 '**********************************************
 Public Class TripleDES
-    'placeholder values - supply the real key and iv
+    'the key and iv are in the code, so the result is also protected for the current Windows user
+    '(DPAPI): only that user can decrypt a stored password
     Private key() As Byte = {1, 2, 3, 4, 5, 6, 7, 8, 9, 10, 11, 12, 13, 14, 15, 16, 17, 18, 19, 20, 21, 22, 23, 24}
     Private iv() As Byte = {1, 2, 3, 4, 5, 6, 7, 8}
 
@@ -252,7 +257,7 @@ Public Class TripleDES
         storestr.Read(encarray, 0, CInt(storestr.Length))
         encstream.Close()
 
-        Encrypt = encarray
+        Encrypt = System.Security.Cryptography.ProtectedData.Protect(encarray, Nothing, System.Security.Cryptography.DataProtectionScope.CurrentUser)
 
         Exit Function
 L0:
@@ -264,6 +269,7 @@ L0:
 
         On Error GoTo L0
 
+        inputInBytes = System.Security.Cryptography.ProtectedData.Unprotect(inputInBytes, Nothing, System.Security.Cryptography.DataProtectionScope.CurrentUser)
         Dim enstr As New System.Text.UTF8Encoding
         Dim des As New System.Security.Cryptography.TripleDESCryptoServiceProvider()
         Dim desdecryp As System.Security.Cryptography.ICryptoTransform = des.CreateDecryptor(key, iv)

@@ -88,6 +88,7 @@ Public Class RuleTests
                 AddCommandParam("pF", OdbcType.VarChar, "null")
                 AddCommandParam("pG", OdbcType.VarChar, "")
                 AddCommandParam("pH", OdbcType.Char, "x")
+                AddCommandParam("pI", OdbcType.DateTime, "not a date")
                 Assert.Equal("execute procedure csp_subscribermodify ( pAuditAlias=?,pAuditComponent=?,pA=?::lvarchar,pB=42,pC=1,pD=0," &
                              "pE='2009-01-02 03:04:05'::datetime year to fraction,pF=NULL,pH=?,", oText.GetValue(Nothing))
 
@@ -104,6 +105,16 @@ Public Class RuleTests
                 Assert.Equal("it's.wav", CStr(Query("SELECT VoiceName FROM vw_User WHERE ObjectID=?", strID)))
                 StartNewCommand("csp_subscribermodify", True)
                 Assert.Equal("execute procedure csp_subscribermodify ( pAuditAlias=?,pAuditComponent=?,", oText.GetValue(Nothing))
+
+                ' A procedure that completes without a row gives no ID, and the connection goes on.
+                Query("CREATE OR REPLACE FUNCTION pg_temp.csp_none(pAuditAlias text DEFAULT NULL, pAuditComponent text DEFAULT NULL) " &
+                      "RETURNS SETOF text LANGUAGE sql AS 'SELECT NULL::text WHERE false'")
+                StartNewCommand("pg_temp.csp_none", True)
+                Dim strOut As String = "", strError As String = ""
+                Assert.True(ExecuteProc(strOut, Nothing, strError))
+                Assert.Null(strOut)
+                Assert.Equal("No ObjectID returned", strError)
+                Assert.Equal("mjones", strReturnSingleValueFromQuery("SELECT Alias FROM vw_User WHERE DTMFAccessID='1002'"))
             End Sub)
     End Sub
 
@@ -133,6 +144,15 @@ Public Class RuleTests
                 Dim oSecret As Byte() = oDES.Encrypt("pässwörd 1")
                 Assert.NotEqual(Text.Encoding.UTF8.GetBytes("pässwörd 1"), oSecret)
                 Assert.Equal("pässwörd 1", oDES.Decrypt(oSecret))
+                ' The key and IV in the code alone do not decrypt it.
+                Dim oCode = {"key", "iv"}.Select(Function(s) CType(GetType(TripleDES).GetField(s, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(oDES), Byte())).ToArray()
+                Dim strFromCode As String = ""
+                Try
+                    Dim oDecryptor = New Security.Cryptography.TripleDESCryptoServiceProvider().CreateDecryptor(oCode(0), oCode(1))
+                    strFromCode = Text.Encoding.UTF8.GetString(oDecryptor.TransformFinalBlock(oSecret, 0, oSecret.Length))
+                Catch ex As Security.Cryptography.CryptographicException
+                End Try
+                Assert.NotEqual("pässwörd 1", strFromCode)
 
                 ' A settings file from before WindowsLoginName is replaced by the clean one.
                 Dim strSettings As String = Path.Combine(MyProject.Application.Info.DirectoryPath, "settings.mdb")
