@@ -144,7 +144,7 @@ Public Class frmSearchForCOS
             Exit Sub
         End If
 
-        If gridCOS.ActiveRow.Index < 0 Then
+        If gridCOS.ActiveRow Is Nothing OrElse gridCOS.ActiveRow.Index < 0 Then
             MsgBox("You must select a class of service first")
             Exit Sub
         End If

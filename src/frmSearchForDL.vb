@@ -111,6 +111,9 @@ Public Class frmSearchForDL
             If Debugger.IsAttached Then Debugger.Break()
             Me.Cursor = Cursors.Default
             MsgBox("Error updating grid column formats:" & exceptNew.Message.ToString)
+            buttonCancel.Enabled = True
+            buttonFind.Enabled = True
+            buttonOK.Enabled = True
             Exit Sub
         End Try
         Me.Cursor = Cursors.Default

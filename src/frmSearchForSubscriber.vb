@@ -186,7 +186,7 @@ Public Class frmSearchForSubscriber
             MsgBox("You must select a subscriber first")
             Exit Sub
         End If
-        If gridSubscribers.ActiveRow.Index < 0 Then
+        If gridSubscribers.ActiveRow Is Nothing OrElse gridSubscribers.ActiveRow.Index < 0 Then
             MsgBox("You must select a subscriber first")
             Exit Sub
         End If

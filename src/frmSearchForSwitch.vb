@@ -69,10 +69,12 @@ Public Class frmSearchForSwitch
 
 
     ''' <summary>
-    ''' Activated fires whenever the form regains focus, so the list reloads and the result resets
-    ''' to cancelled each time; only ReturnSelectedSwitch sets bCancelHit to False.
+    ''' Each time the form is shown the list reloads and the result resets to cancelled; only
+    ''' ReturnSelectedSwitch sets bCancelHit to False. Not on Activated: closing a message box
+    ''' reactivates the form, which would reload and show the box again.
     ''' </summary>
-    Private Sub frmSearchForDL_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub frmSearchForSwitch_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.VisibleChanged
+        If Not Me.Visible Then Exit Sub
         LoadSwitchInfo()
         strDisplayName = Nothing
         strObjectID = Nothing
@@ -92,7 +94,7 @@ Public Class frmSearchForSwitch
             MsgBox("You must select a switch first")
             Exit Sub
         End If
-        If gridSwitch.ActiveRow.Index < 0 Then
+        If gridSwitch.ActiveRow Is Nothing OrElse gridSwitch.ActiveRow.Index < 0 Then
             MsgBox("You must select a switch first")
             Exit Sub
         End If

@@ -291,6 +291,7 @@ ErrHandler1:
             iCurrentPrivateListID = iPrivateListID
             strTempListStringID = strFindPrivateList(strCurrentUserListOwnerObjectID, iPrivateListID)
             If strTempListStringID.Length = 0 Then
+                strCurrentListStringID = ""
                 MyLog("(error) private list was not found or could not be created for user with alias=" & strUserAlias & " and listID=" & iPrivateListID.ToString, True, True, False, False, False)
                 Exit Function
             Else

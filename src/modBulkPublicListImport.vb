@@ -230,8 +230,8 @@ vbalineprocess_Error:
             strLastListExtension = ""
             strLastListObjectID = ""
 
-            'find the list object by alias
-            If bIsListSelectedInGrid(strListAlias, strListExtension, strListObjectID) Then
+            'find the list object by alias; a list in neither grid is created
+            If bIsListSelectedInGrid(strListAlias, strListExtension, strListObjectID) OrElse strListObjectID.Length = 0 Then
                 If strListObjectID.Length = 0 Then
                     MyLog("List not found using alias=" & strListAlias & " and extension=" & strListExtension & " - creating new list", True, True, False, False, False)
                     strListObjectID = strCreatePublicList(strListAlias, strListExtension, strListName)
@@ -388,7 +388,7 @@ vbaerror:
 
         'no list found: search the subscriber alias grid to get the list obejct ID
         For Each aurow In Page2_SelectUsers.gridSubscribers.Rows
-            If StrComp(strListExtension, aurow.Cells("DTMFAccessID").Value.ToString, vbTextCompare) = 0 Then
+            If strListExtension.Length > 0 AndAlso StrComp(strListExtension, aurow.Cells("DTMFAccessID").Value.ToString, vbTextCompare) = 0 Then
                 strListObjectID = aurow.Cells("ObjectID").Value.ToString
                 If aurow.Cells("selected").Value.Equals(True) Then bIsListSelectedInGrid = True
                 Exit Function
@@ -518,9 +518,9 @@ vbaexit:
 vbaerror:
         If Debugger.IsAttached Then Debugger.Break()
         MyLog("(error) in bGetMemberObjectID on modBulkPOublicImport:" & Err.Description, True, True, False, False, False)
-        ' After an error, execution continues, and the function returns False unless a match had
+        ' After an error the lookup stops, and the function returns False unless a match had
         ' already been recorded.
-        Resume Next
+        Resume vbaexit
 
     End Function
 End Module

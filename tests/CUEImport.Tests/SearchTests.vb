@@ -25,6 +25,10 @@ Public Class SearchTests
         Return oRow
     End Function
 
+    Private Shared Sub NoActiveRow(ByVal oGrid As UltraGrid)
+        oGrid.Controls.OfType(Of DataGridView).First().CurrentCell = Nothing
+    End Sub
+
     <Fact>
     Public Sub Job17_SearchDialogs_FindAndReturnTheActiveRow()
         Run(Sub()
@@ -54,6 +58,9 @@ Public Class SearchTests
 
                 With Forms.frmSearchForCOS
                     Find(Forms.frmSearchForCOS, "", "Starts with", "sys")
+                    NoActiveRow(.gridCOS)
+                    .buttonOK.PerformClick()
+                    Assert.Equal("You must select a class of service first", LastMessage())
                     Pick(.gridCOS, "DisplayName", "System")
                     .buttonOK.PerformClick()
                     Assert.False(.bCancelHit)
@@ -69,10 +76,11 @@ Public Class SearchTests
                 End With
 
                 With Forms.frmSearchForSwitch
-                    ' Xvfb has no window manager to activate the shown dialog, so the test does.
                     .Show()
-                    GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Forms.frmSearchForSwitch, {EventArgs.Empty})
                     Assert.True(.gridSwitch.Rows.Count > 0)
+                    NoActiveRow(.gridSwitch)
+                    .buttonOK.PerformClick()
+                    Assert.Equal("You must select a switch first", LastMessage())
                     Pick(.gridSwitch, "DisplayName", "PhoneSystem")
                     .buttonOK.PerformClick()
                     Assert.False(.bCancelHit)
