@@ -97,6 +97,7 @@ Page1_buttonOpenBackupFile_Click_Error:
         If Debugger.IsAttached = True Then
             Stop
         End If
+        MsgBox("Error opening the CUE backup file: " & Err.Description)
         Resume Next
 
     End Sub

@@ -70,9 +70,11 @@ ERR_HANDLER:
         rowEnumerator = gridSubscribers.Rows.GetEnumerator()
         Dim DTMFAccessIDArr As New ArrayList
         Dim bIsConflict As Boolean = False
+        Dim bAnyConflict As Boolean = False
         Do While rowEnumerator.MoveNext()
             row = rowEnumerator.Current
             If row.Cells("selected").Value.Equals(True) Then
+                bIsConflict = False
                 If row.Cells("Alias").Text.Length > 0 Then
                     If Not strAlias.Contains(row.Cells("Alias").Text.ToUpper()) Then
                         strAlias.Add(row.Cells("Alias").Text.ToUpper())
@@ -110,6 +112,7 @@ ERR_HANDLER:
                     End If
                 End If
                 bOneUserSelected = True
+                bAnyConflict = bAnyConflict Or bIsConflict
 
                 If bIsConflict Then
                     row.Appearance.BackColor = Color.Magenta
@@ -132,7 +135,7 @@ ERR_HANDLER:
 
 
         ' Each duplicate has already produced its own message, so none is shown here.
-        If bIsConflict Then
+        If bAnyConflict Then
             Exit Function
         ElseIf bOneUserSelected Then
             bOKToProceed = True
@@ -705,6 +708,7 @@ ERR_HANDLER:
             If OpenFileDialog1.FileName.Length >= 3 Then
                 If Not (FileIO.FileSystem.FileExists(OpenFileDialog1.FileName)) Then
                     MsgBox("Unable to find file=" & OpenFileDialog1.FileName)
+                    badRowOutputFile.Close()
                     Exit Sub
                 End If
                 CSVFilePath = OpenFileDialog1.FileName
@@ -712,6 +716,8 @@ ERR_HANDLER:
                 Try
                     reader = New TextFieldParser(CSVFilePath)
                 Catch ex As Exception
+                    MsgBox("Unable to open input CSV file name:" & CSVFilePath & ", Error=" & ex.Message)
+                    badRowOutputFile.Close()
                     Exit Sub
                 End Try
                 reader.TextFieldType = FieldType.Delimited
@@ -719,6 +725,8 @@ ERR_HANDLER:
                 reader.HasFieldsEnclosedInQuotes = False 'this is important to support CSV lines that contain a quote in them
                 If reader.EndOfData Then
                     MsgBox("Invalid CSV file format - check the help file for CSV file format details")
+                    reader.Close()
+                    badRowOutputFile.Close()
                     Return
                 End If
                 Try
@@ -728,6 +736,8 @@ ERR_HANDLER:
                         System.Diagnostics.Debugger.Break()
                     End If
                     MsgBox("Unable to read line from input CSV file name:" & CSVFilePath & ", Error=" & ex.ToString)
+                    reader.Close()
+                    badRowOutputFile.Close()
                     Return
                 End Try
 
@@ -767,6 +777,7 @@ ERR_HANDLER:
                         End If
                         MsgBox("Error closing CSV file : " & ex.ToString)
                     End Try
+                    badRowOutputFile.Close()
                     Return
                 End If
                 If newaliasIndex < 0 And newextensionIndex < 0 Then
@@ -779,6 +790,7 @@ ERR_HANDLER:
                         End If
                         MsgBox("Error closing CSV file: " & ex.ToString)
                     End Try
+                    badRowOutputFile.Close()
                     Return
                 End If
 
@@ -806,6 +818,8 @@ ERR_HANDLER:
                             MsgBox("Failed to write line to CSV output file. " & vbCr & vbLf & "File name=" & BadRowFilePath & vbCr & vbLf & "Error=" & exc.ToString)
                             Exit Do
                         End Try
+                        reader.Close()
+                        badRowOutputFile.Close()
                         Exit Sub
                     End Try
                     ' Any column count other than the header's, more or fewer, is rejected with
@@ -872,6 +886,7 @@ ERR_HANDLER:
                         End If
                     End If
                 Loop
+                reader.Close()
                 'close the bad rows output file
                 Try
                     badRowOutputFile.Close()
@@ -898,9 +913,10 @@ ERR_HANDLER:
                         If Not String.IsNullOrEmpty(re) Then
                             row.Cells(5).Value = CType(re.Trim, String)
                         End If
-                        ' Unlike the cell-edit handler, this looks up ra and re as they are. It
-                        ' does not fall back to the original alias or extension when one of them
-                        ' is empty.
+                        ' Like the cell-edit handler, an empty new value falls back to the
+                        ' row's new value, else its original, for the lookup.
+                        If String.IsNullOrEmpty(ra) Then ra = If(row.Cells(1).Text.Length > 0, row.Cells(1).Text, row.Cells(0).Text)
+                        If String.IsNullOrEmpty(re) Then re = If(row.Cells(5).Text.Length > 0, row.Cells(5).Text, row.Cells(4).Text)
                         If (modDBFunctions.bFindSubscriberByAliasOrExtension(ra, re, conflictDetail, iObjectIdIgnored, aliasForFind)) Then
                             row.Cells("Conflicts").Value = aliasForFind
                             row.Appearance.BackColor = Color.Red

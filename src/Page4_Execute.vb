@@ -304,6 +304,7 @@ ErrHandler:
             Exit Sub
         End If
 
+        bResult = False
         modDBFunctions.StartNewCommand("csp_subscribermodify", True)
         modDBFunctions.AddCommandParam("pObjectID", Odbc.OdbcType.Char, strUserObjectID)
         modDBFunctions.AddCommandParam("pVoiceName", Odbc.OdbcType.VarChar, theRemoteFileName)

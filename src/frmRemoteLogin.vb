@@ -28,6 +28,7 @@ Public Class frmRemoteLogin
         Dim errmsg As String = "" 'msg to display if open fails
         Try
             OdbcConnection1.Open() 'Open the data connection
+            e.Result = e.Argument 'the login fields as they were when OK was clicked
         Catch excep As OdbcException 'Connection failed, report error to the user
             errmsg = "Connection To Remote Server Failed: " & _
             excep.Message.ToString & vbCrLf & _
@@ -58,9 +59,10 @@ Public Class frmRemoteLogin
         ElseIf e.Cancelled Then
             End
         ElseIf (OdbcConnection1.State = ConnectionState.Open) Then 'If the connection is OK then close this form and show the main form
-            ' The port text already passed the IsNumeric check in OK_Click before the worker
-            ' started.
-            AddServerLoginInfo(txtServerName.Text, txtUserName.Text, CInt(txtPort.Text), txtPassword.Text)
+            ' The fields used to connect are saved, not any edited meanwhile. The port text already
+            ' passed the IsNumeric check in OK_Click before the worker started.
+            Dim strUsed() As String = CType(e.Result, String())
+            AddServerLoginInfo(strUsed(0), strUsed(1), CInt(strUsed(2)), strUsed(3))
             Page1_MainForm.Show()
             Me.Hide()
         Else
@@ -110,7 +112,7 @@ Public Class frmRemoteLogin
         ' this new worker.
         backgroundWorker1 = New BackgroundWorker()
         backgroundWorker1.WorkerSupportsCancellation = True
-        backgroundWorker1.RunWorkerAsync()
+        backgroundWorker1.RunWorkerAsync(New String() {txtServerName.Text, txtUserName.Text, txtPort.Text, txtPassword.Text})
 
     End Sub
 

@@ -85,6 +85,7 @@ Err_Handler:
 
 Exit_Here:
         myGraphics.Dispose()
+        gradientBrush.Dispose()
 
         Exit Sub
 
@@ -97,6 +98,7 @@ Err_Handler:
 
     Protected Overrides Sub OnPaint(ByVal pe As System.Windows.Forms.PaintEventArgs)
         DrawGradient(Color.RoyalBlue, Color.White, Drawing2D.LinearGradientMode.Horizontal)
+        MyBase.OnPaint(pe)
     End Sub
 
     Private Sub buttonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles buttonHelp.Click

@@ -130,6 +130,12 @@ Public Class SelectUsersTests
                 Forms.Page2_SelectUsers.ImportFromCSV.PerformClick()
                 Assert.StartsWith("Invalid CSV format.  Both an ALIAS and EXTENSION column are required", LastMessage())
 
+                ' Only a new alias: the lookup keeps the row's extension, which conflicts.
+                NextFile = DataFile("new_alias_only.csv")
+                Forms.Page2_SelectUsers.ImportFromCSV.PerformClick()
+                Assert.Equal("alee2", Row("alee").Cells("NewAlias").Text)
+                Assert.Equal("Conflicting extension=1002", Row("alee").Cells("Conflicts").Text)
+
                 Messages.Clear()
                 NextFile = DataFile("renames.csv")
                 Forms.Page2_SelectUsers.ImportFromCSV.PerformClick()
