@@ -1,8 +1,8 @@
-''' <summary>Job 12: page 4 creates the selected users on the server with their recorded names.</summary>
+''' <summary>Page 4 creates the selected users on the server with their recorded names.</summary>
 Public Class ImportTests
 
     <Fact>
-    Public Sub Job12_Go_CreatesTheUserAndUploadsItsRecordedName()
+    Public Sub Go_CreatesTheUserAndUploadsItsRecordedName()
         Run(Sub()
                 OpenBackup()
                 Dim strAlias As String = "bnew" & DateTime.Now.ToString("HHmmssfff")

@@ -1,11 +1,11 @@
 Imports System.Net
 Imports System.Net.Sockets
 
-''' <summary>Jobs 1 to 3: the login form, its saved servers and its Cancel button.</summary>
+''' <summary>The login form, its saved servers and its Cancel button.</summary>
 Public Class LoginTests
 
     <Fact>
-    Public Sub Job01_LogIn_RefusesEachMissingFieldThenConnectsAndSavesTheLogin()
+    Public Sub LogIn_RefusesEachMissingFieldThenConnectsAndSavesTheLogin()
         Run(Sub()
                 Dim oCases = {({"", Port, User, Password, "You must provide a server name"}),
                               ({Host, "", User, Password, "You must provide a port number"}),
@@ -29,7 +29,7 @@ Public Class LoginTests
     End Sub
 
     <Fact>
-    Public Sub Job01_FailedLogin_AddsTheHintForTheServersErrorCode()
+    Public Sub FailedLogin_AddsTheHintForTheServersErrorCode()
         Run(Sub()
                 ' Nothing listens on port 1 of this machine: the server is not reachable.
                 FillLogin(Host, "1", User, Password)
@@ -48,7 +48,7 @@ Public Class LoginTests
     End Sub
 
     <Fact>
-    Public Sub Job02_SavedServers_ListMostRecentFirstAndFillTheFields()
+    Public Sub SavedServers_ListMostRecentFirstAndFillTheFields()
         Run(Sub()
                 LogIn()
                 Dim strOld As String = "old-" & Guid.NewGuid().ToString("N")
@@ -76,7 +76,7 @@ Public Class LoginTests
     End Sub
 
     <Fact>
-    Public Sub Job03_CancelWhileConnecting_AsksAndNoKeepsTheForm()
+    Public Sub CancelWhileConnecting_AsksAndNoKeepsTheForm()
         ' A listener that accepts and never answers keeps the connection attempt running.
         Dim oListener As New TcpListener(IPAddress.Loopback, 0)
         oListener.Start()

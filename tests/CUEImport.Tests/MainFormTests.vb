@@ -1,10 +1,10 @@
 Imports System.Net
 
-''' <summary>Jobs 4 to 6 and 13 to 16: the main form, the wizard's buttons, About and Help.</summary>
+''' <summary>The main form, the wizard's buttons, About and Help.</summary>
 Public Class MainFormTests
 
     <Fact>
-    Public Sub Job04_MainForm_ReadsVersionLocationAndTemplates()
+    Public Sub MainForm_ReadsVersionLocationAndTemplates()
         Run(Sub()
                 LogIn()
                 Assert.Equal(CStr(Query("SELECT Version FROM vw_Version")), UnityVer.sVersion)
@@ -17,7 +17,7 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
-    Public Sub Job05_OpenBackup_CountsUsersAndGroupsAndRemembersTheFolder()
+    Public Sub OpenBackup_CountsUsersAndGroupsAndRemembersTheFolder()
         Run(Sub()
                 OpenBackup("groups_only.ldif", False)
                 Assert.Equal("Invalid CUE backup file - no users or groups found in selected file.", LastMessage())
@@ -35,7 +35,7 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
-    Public Sub Job06_NextWithoutFile_IsRefused()
+    Public Sub NextWithoutFile_IsRefused()
         Run(Sub()
                 ToMainForm()
                 Forms.Page1_MainForm.textCUEBackupFilePath.Text = ""
@@ -46,7 +46,7 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
-    Public Sub Job13_Navigation_KeepsPositionAndSizeAndExitAsksFirst()
+    Public Sub Navigation_KeepsPositionAndSizeAndExitAsksFirst()
         Run(Sub()
                 OpenBackup(bToPage2:=False)
                 Dim oMain = Forms.Page1_MainForm, oPage2 = Forms.Page2_SelectUsers
@@ -72,7 +72,7 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
-    Public Sub Job14_AboutBox_ShowsTheAssemblysDetails()
+    Public Sub AboutBox_ShowsTheAssemblysDetails()
         Run(Sub()
                 ToMainForm()
                 Dim strSeen As String = ""
@@ -87,7 +87,7 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
-    Public Sub Job15_UpdateCheck_ComparesThePagesNewestVersion()
+    Public Sub UpdateCheck_ComparesThePagesNewestVersion()
         ' The version page is served on loopback; the run's proxy setting points the program's
         ' request for it there, as the README's start command does.
         Dim oListener As New HttpListener
@@ -130,7 +130,7 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
-    Public Sub Job16_Help_OpensTheHelpFileOrReportsItMissing()
+    Public Sub Help_OpensTheHelpFileOrReportsItMissing()
         Run(Sub()
                 Dim strHelp As String = Path.Combine(MyProject.Application.Info.DirectoryPath, "Help", "CUEImport.htm")
                 Dim iStart As Integer = ViewerLog().Length

@@ -1,7 +1,7 @@
 Imports System.Data.Odbc
 Imports System.Reflection
 
-''' <summary>The rules the jobs rest on: lookups, validation, statement text, version and settings.</summary>
+''' <summary>The rules the wizard rests on: lookups, validation, statement text, version and settings.</summary>
 Public Class RuleTests
 
     <Fact>

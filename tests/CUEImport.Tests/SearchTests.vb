@@ -1,6 +1,6 @@
 Imports Infragistics.Win.UltraWinGrid
 
-''' <summary>Job 17: the search dialogs query the server and hand back the active row.</summary>
+''' <summary>The search dialogs query the server and hand back the active row.</summary>
 Public Class SearchTests
 
     Private Shared Sub Find(ByVal f As Form, ByVal strBy As String, ByVal strAs As String, ByVal strText As String)
@@ -30,7 +30,7 @@ Public Class SearchTests
     End Sub
 
     <Fact>
-    Public Sub Job17_SearchDialogs_FindAndReturnTheActiveRow()
+    Public Sub SearchDialogs_FindAndReturnTheActiveRow()
         Run(Sub()
                 LogIn()
                 With Forms.frmSearchForSubscriber

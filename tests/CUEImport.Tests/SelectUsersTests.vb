@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports Infragistics.Win.UltraWinGrid
 
-''' <summary>Jobs 7 to 11: page 2's grid of the backup's users, its checks and its CSV files.</summary>
+''' <summary>Page 2's grid of the backup's users, its checks and its CSV files.</summary>
 Public Class SelectUsersTests
 
     Private Shared Function View() As DataGridView
@@ -13,7 +13,7 @@ Public Class SelectUsersTests
     End Function
 
     <Fact>
-    Public Sub Job07_SelectUsers_ListsCompleteEntriesSortedWithConflicts()
+    Public Sub SelectUsers_ListsCompleteEntriesSortedWithConflicts()
         Run(Sub()
                 OpenBackup()
                 Assert.Contains(Messages, Function(m) m.StartsWith("Duplicate subscriber encountered in CUE backup file, Alias=BNEW, Display Name=Bobby Newer"))
@@ -41,7 +41,7 @@ Public Class SelectUsersTests
     End Sub
 
     <Fact>
-    Public Sub Job08_EditNewAliasAndExtension_ChecksAgainWithTheEffectiveValues()
+    Public Sub EditNewAliasAndExtension_ChecksAgainWithTheEffectiveValues()
         Run(Sub()
                 OpenBackup()
                 For Each strKey In {"Alias", "DisplayName", "Conflicts", "NewAlias", "NewDTMFAccessID"}
@@ -71,7 +71,7 @@ Public Class SelectUsersTests
     End Sub
 
     <Fact>
-    Public Sub Job09_NextFromPage2_RefusesNoneDuplicatesAndConflicts()
+    Public Sub NextFromPage2_RefusesNoneDuplicatesAndConflicts()
         Run(Sub()
                 OpenBackup()
                 Dim oPage = Forms.Page2_SelectUsers
@@ -99,7 +99,7 @@ Public Class SelectUsersTests
     End Sub
 
     <Fact>
-    Public Sub Job10_ExportToCsv_WritesTheSelectedRowsAndShowsThem()
+    Public Sub ExportToCsv_WritesTheSelectedRowsAndShowsThem()
         Run(Sub()
                 OpenBackup()
                 Forms.Page2_SelectUsers.ExportToCsv.PerformClick()
@@ -120,7 +120,7 @@ Public Class SelectUsersTests
     End Sub
 
     <Fact>
-    Public Sub Job11_ImportFromCsv_AppliesNewValuesAndReportsBadLines()
+    Public Sub ImportFromCsv_AppliesNewValuesAndReportsBadLines()
         Run(Sub()
                 OpenBackup()
                 NextFile = DataFile("no_new_columns.csv")
