@@ -1,6 +1,6 @@
 Public NotInheritable Class AboutBox
 
-    Private Sub AboutBox1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub AboutBox_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Any failing step is skipped, so a label whose value cannot be read keeps its designer
         ' text, such as "Version".
         On Error Resume Next

@@ -30,7 +30,7 @@ Public Class Page1_MainForm
         myFinalExit(False)
     End Sub
 
-    Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Page1_MainForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         InitVersionInfo()
         If Not bIsVersionGreaterThanOrEqualTo(2, 1, 0, 0, True) Then

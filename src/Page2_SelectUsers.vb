@@ -12,7 +12,7 @@ Public Class Page2_SelectUsers
 
     Private sqlCommand As New System.Data.Odbc.OdbcCommand
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Page2_SelectUsers_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         labelTitle.Text = "Select Users For Import"
     End Sub
 
@@ -534,7 +534,7 @@ ERR_HANDLER:
     ''' <summary>
     ''' lblUsersInGrid has no anchor, so it is placed here on every resize.
     ''' </summary>
-    Private Sub Page4_SelectUsers_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub Page2_SelectUsers_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.lblUsersInGrid.Top = Me.Size.Height - Me.lblUsersInGrid.Size.Height - 53
         Me.lblUsersInGrid.Left = 11
         Me.lblUsersInGrid.BringToFront()

@@ -8,7 +8,7 @@ Imports Infragistics.Win.UltraWinDataSource
 ''' </summary>
 Public Class Page3_SelectLists
 
-    Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Page3_SelectLists_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Me.labelTitle.Text = "Select Distribution Lists For Import"
         formPrev = Page2_SelectUsers
@@ -471,7 +471,7 @@ Err_Renamed:
 
     End Sub
 
-    Private Sub Page4_SelectUsers_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub Page3_SelectLists_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
 
         ' This keeps the label a fixed 53 px above the bottom of the outer form size. For example,
         ' a form 500 high with a 13 px label puts the label top at 434.

@@ -117,7 +117,7 @@ Public Class frmSearchForCOS
     ''' Runs on every activation, so a reused hidden form starts with no result and reports cancel
     ''' until OK or a double-click succeeds.
     ''' </summary>
-    Private Sub frmSearchForDL_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub frmSearchForCOS_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         textSearchString.Text = ""
         textSearchString.Focus()
         strDisplayName = Nothing
@@ -125,7 +125,7 @@ Public Class frmSearchForCOS
         bCancelHit = True
     End Sub
 
-    Private Sub frmSearchForDL_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmSearchForCOS_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         comboSearchAs.SelectedIndex = 0
     End Sub
 

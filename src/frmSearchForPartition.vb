@@ -86,7 +86,7 @@ Public Class frmSearchForPartition
         buttonOK.Enabled = True
     End Sub
 
-    Private Sub frmSearchForDL_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub frmSearchForPartition_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         textSearchString.Text = ""
         textSearchString.Focus()
         strDisplayName = Nothing
@@ -97,7 +97,7 @@ Public Class frmSearchForPartition
         bCancelHit = True
     End Sub
 
-    Private Sub frmSearchForDL_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmSearchForPartition_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' DropDownList keeps Text to one of the three items, and index 0 makes the default "Starts
         ' with".
         comboSearchAs.SelectedIndex = 0
@@ -127,7 +127,7 @@ Public Class frmSearchForPartition
         Me.Hide()
     End Sub
 
-    Private Sub gridCOS_DoubleClickRow(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.DoubleClickRowEventArgs) Handles gridPartition.DoubleClickRow
+    Private Sub gridPartition_DoubleClickRow(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.DoubleClickRowEventArgs) Handles gridPartition.DoubleClickRow
         ReturnSelectedPartition()
     End Sub
 
