@@ -157,10 +157,10 @@ ERR_HANDLER:
     Private Sub LoadUsersFromCUEBackup(ByVal strPathToCUEBackupFile As String)
 
         Dim IOreader_CUEBackupFile As StreamReader
-        Dim strCUE32Alias As String = ""
-        Dim iUserObjectId As Integer = 0
+        Dim strObjectIDIgnored As String = ""
+        Dim iMatchCountIgnored As Integer = 0
         Dim strLine, strLoginAlias, strFirstName, strLastName, strDisplayName, strExtension As String
-        Dim strCUE32DTMFAccessId As String = ""
+        Dim strConflictsIgnored As String = ""
 
 
 
@@ -237,7 +237,7 @@ ERR_HANDLER:
                 ' A user is listed only with an alias, an extension, a display name and at least a
                 ' first or last name. Every field starts as "", so none of these is Nothing.
                 If (strLoginAlias.Length > 0 And strExtension.Length > 0 And strDisplayName.Length > 0 And (strFirstName.Length > 0 Or strLastName.Length > 0)) Then
-                    modDBFunctions.bFindSubscriberByAliasOrExtension(strLoginAlias, strExtension, strCUE32Alias, iUserObjectId, strCUE32DTMFAccessId)
+                    modDBFunctions.bFindSubscriberByAliasOrExtension(strLoginAlias, strExtension, strObjectIDIgnored, iMatchCountIgnored, strConflictsIgnored)
                     AddUserToGrid(strLoginAlias, strExtension, strFirstName, strLastName, strDisplayName)
                 End If
             End If
@@ -366,30 +366,30 @@ ERR_HANDLER:
     ''' lookup uses ("jsmith", "2002"). Invalid input is blanked rather than kept.
     ''' </summary>
     Private Sub gridSubscribers_AfterCellUpdate(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.CellEventArgs) Handles gridSubscribers.AfterCellUpdate
-        Dim iTemp As Integer
-        Dim strCallHandlerAlias As String = ""
-        Dim alis, strNewAlias As String
-        Dim ext As String
+        Dim iMatchCount As Integer
+        Dim strObjectID As String = ""
+        Dim strAlias, strConflicts As String
+        Dim strExtension As String
 
-        strNewAlias = ""
+        strConflicts = ""
         If StrComp(e.Cell.Column.Key.ToString, "NewAlias") = 0 Then
             If Not (modDBFunctions.bIsValidAlias(e.Cell.Text, True)) Then
                 e.Cell.Value = ""
             Else
                 If (e.Cell.Row.Cells("NewAlias").Text.Length > 0) Then
-                    alis = e.Cell.Row.Cells("NewAlias").Text
+                    strAlias = e.Cell.Row.Cells("NewAlias").Text
                 Else
-                    alis = e.Cell.Row.Cells("Alias").Text
+                    strAlias = e.Cell.Row.Cells("Alias").Text
                 End If
                 If (e.Cell.Row.Cells("NewDTMFAccessID").Text.Length > 0) Then
-                    ext = e.Cell.Row.Cells("NewDTMFAccessID").Text
+                    strExtension = e.Cell.Row.Cells("NewDTMFAccessID").Text
                 Else
-                    ext = e.Cell.Row.Cells("DTMFAccessID").Text
+                    strExtension = e.Cell.Row.Cells("DTMFAccessID").Text
                 End If
-                If (modDBFunctions.bFindSubscriberByAliasOrExtension(alis, ext, strCallHandlerAlias, iTemp, strNewAlias)) Then
+                If (modDBFunctions.bFindSubscriberByAliasOrExtension(strAlias, strExtension, strObjectID, iMatchCount, strConflicts)) Then
                     ' Conflicts holds the fifth output of the lookup. bOKToProceed refuses to go
                     ' on while it is non-empty.
-                    e.Cell.Row.Cells("Conflicts").Value = strNewAlias
+                    e.Cell.Row.Cells("Conflicts").Value = strConflicts
                     e.Cell.Row.Appearance.BackColor = Color.Red
                     Return
                 Else
@@ -402,17 +402,17 @@ ERR_HANDLER:
                 e.Cell.Value = ""
             Else
                 If (e.Cell.Row.Cells("NewAlias").Text.Length > 0) Then
-                    alis = e.Cell.Row.Cells("NewAlias").Text
+                    strAlias = e.Cell.Row.Cells("NewAlias").Text
                 Else
-                    alis = e.Cell.Row.Cells("Alias").Text
+                    strAlias = e.Cell.Row.Cells("Alias").Text
                 End If
                 If (e.Cell.Row.Cells("NewDTMFAccessID").Text.Length > 0) Then
-                    ext = e.Cell.Row.Cells("NewDTMFAccessID").Text
+                    strExtension = e.Cell.Row.Cells("NewDTMFAccessID").Text
                 Else
-                    ext = e.Cell.Row.Cells("DTMFAccessID").Text
+                    strExtension = e.Cell.Row.Cells("DTMFAccessID").Text
                 End If
-                If (modDBFunctions.bFindSubscriberByAliasOrExtension(alis, ext, strCallHandlerAlias, iTemp, strNewAlias)) Then
-                    e.Cell.Row.Cells("Conflicts").Value = strNewAlias
+                If (modDBFunctions.bFindSubscriberByAliasOrExtension(strAlias, strExtension, strObjectID, iMatchCount, strConflicts)) Then
+                    e.Cell.Row.Cells("Conflicts").Value = strConflicts
                     e.Cell.Row.Appearance.BackColor = Color.Red
                     Return
                 Else
@@ -492,7 +492,7 @@ ERR_HANDLER:
     Private Sub AddUserToGrid(ByVal strAlias As String, ByVal strExtension As String, ByVal strFirstName As String, ByVal strLastName As String, ByVal strDisplayName As String)
 
         Dim row As Infragistics.Win.UltraWinDataSource.UltraDataRow
-        Dim I As Integer
+        Dim iMatchCount As Integer
         Dim strResultIgnored As String = ""
         Dim strResultConflicts As String = ""
 
@@ -516,7 +516,7 @@ ERR_HANDLER:
 
         ' The lookup result decides the initial Conflicts text, which UpdateGridDisplay then
         ' colours red.
-        If modDBFunctions.bFindSubscriberByAliasOrExtension(strAlias, strExtension, strResultIgnored, I, strResultConflicts) Then
+        If modDBFunctions.bFindSubscriberByAliasOrExtension(strAlias, strExtension, strResultIgnored, iMatchCount, strResultConflicts) Then
             row("Conflicts") = strResultConflicts
         Else
             row("Conflicts") = ""
@@ -650,16 +650,16 @@ ERR_HANDLER:
 
         Dim fieldsAll As String()
         Dim row As UltraGridRow
-        Dim NumberOfSubs As Integer
+        Dim lastColumnIndex As Integer
         Dim valueColl As System.Collections.Hashtable
         Dim count As Integer = 0
         Dim CSVFilePath, BadRowFilePath As String
         Dim badRowOutputFile As StreamWriter
+        Dim objectIdIgnored As String = ""
         Dim conflictDetail As String = ""
-        Dim aliasForFind As String = ""
-        Dim iObjectIdIgnored As Integer = -1
+        Dim matchCountIgnored As Integer = -1
 
-        Dim ra, re As String
+        Dim newAlias, newExtension As String
         Dim aliasIndexInFile As Integer
         Dim newaliasIndex As Integer
         Dim extensionIndexInFile As Integer = -1
@@ -668,8 +668,8 @@ ERR_HANDLER:
         Dim strLine As String
         Dim lineNo As Integer
         Dim keyString As String
-        Dim Key As String
-        Dim nKey As String
+        Dim valueString As String
+        Dim storedValue As String
         aliasIndexInFile = -1
         newaliasIndex = -1
         extensionIndexInFile = -1
@@ -743,10 +743,10 @@ ERR_HANDLER:
 
                 ' This is the last index, so an 8-column header gives 7. Every data line must have
                 ' exactly this many columns.
-                NumberOfSubs = UBound(fieldsAll)
+                lastColumnIndex = UBound(fieldsAll)
                 'This is the header of the file and get the information for each field
                 'This is used to get the column number for "Alias" and "Extension"
-                For count = 0 To NumberOfSubs
+                For count = 0 To lastColumnIndex
                     ' Matching ignores case. If a name appears twice, the later column is used.
                     Select Case fieldsAll(count).ToUpper
                         Case "ALIAS"
@@ -825,7 +825,7 @@ ERR_HANDLER:
                     ' Any column count other than the header's, more or fewer, is rejected with
                     ' this reason. lineNo starts at -1 and the total shown is lineNo + 1, so two
                     ' bad lines leave it at 1 and show 2.
-                    If UBound(fieldsAll) <> NumberOfSubs Then
+                    If UBound(fieldsAll) <> lastColumnIndex Then
                         lineNo = lineNo + 1
                         badRowOutputFile.WriteLine(strLine & ",Not Enough Columns")
                         Continue Do
@@ -856,8 +856,8 @@ ERR_HANDLER:
                         lineNo = lineNo + 1
                         Continue Do
                     Else
-                        ra = Nothing
-                        re = Nothing
+                        newAlias = Nothing
+                        newExtension = Nothing
                         'These variables hold the new alias and new extension of the line
                         Dim StrAliasNew As String = Nothing
                         Dim strNewExtension As String = Nothing
@@ -874,10 +874,10 @@ ERR_HANDLER:
                             ' A missing column gives Nothing, which joins as empty, e.g.
                             ' "jsmith2:" when there is no NEW_EXTENSION. The value is split on ":"
                             ' later, so neither value may contain a colon.
-                            Key = StrAliasNew & ":" & strNewExtension
+                            valueString = StrAliasNew & ":" & strNewExtension
                             If Not (valueColl.ContainsKey(keyString)) Then
                                 'add the key information from the datatable used for the UpdateGridDisplay
-                                valueColl.Add(keyString, Key)
+                                valueColl.Add(keyString, valueString)
                                 ' imported starts at -1 and is shown plus 1. It counts distinct
                                 ' keys in the file, e.g. 3 keys show 3 even when no grid row
                                 ' matches.
@@ -902,23 +902,23 @@ ERR_HANDLER:
                     ' designer columns breaks this match.
                     keyString = row.Cells(0).Text.Trim + ":" + row.Cells(4).Text.Trim
                     If valueColl.ContainsKey(keyString) Then
-                        nKey = valueColl.Item(keyString).ToString.Trim
-                        fields = Split(nKey, ":")
-                        ra = fields(0).Trim
-                        re = fields(1).Trim
+                        storedValue = valueColl.Item(keyString).ToString.Trim
+                        fields = Split(storedValue, ":")
+                        newAlias = fields(0).Trim
+                        newExtension = fields(1).Trim
                         ' An empty new value leaves the cell as it is rather than clearing it.
-                        If Not String.IsNullOrEmpty(ra) Then
-                            row.Cells(1).Value = ra.Trim
+                        If Not String.IsNullOrEmpty(newAlias) Then
+                            row.Cells(1).Value = newAlias.Trim
                         End If
-                        If Not String.IsNullOrEmpty(re) Then
-                            row.Cells(5).Value = CType(re.Trim, String)
+                        If Not String.IsNullOrEmpty(newExtension) Then
+                            row.Cells(5).Value = CType(newExtension.Trim, String)
                         End If
                         ' Like the cell-edit handler, an empty new value falls back to the
                         ' row's new value, else its original, for the lookup.
-                        If String.IsNullOrEmpty(ra) Then ra = If(row.Cells(1).Text.Length > 0, row.Cells(1).Text, row.Cells(0).Text)
-                        If String.IsNullOrEmpty(re) Then re = If(row.Cells(5).Text.Length > 0, row.Cells(5).Text, row.Cells(4).Text)
-                        If (modDBFunctions.bFindSubscriberByAliasOrExtension(ra, re, conflictDetail, iObjectIdIgnored, aliasForFind)) Then
-                            row.Cells("Conflicts").Value = aliasForFind
+                        If String.IsNullOrEmpty(newAlias) Then newAlias = If(row.Cells(1).Text.Length > 0, row.Cells(1).Text, row.Cells(0).Text)
+                        If String.IsNullOrEmpty(newExtension) Then newExtension = If(row.Cells(5).Text.Length > 0, row.Cells(5).Text, row.Cells(4).Text)
+                        If (modDBFunctions.bFindSubscriberByAliasOrExtension(newAlias, newExtension, objectIdIgnored, matchCountIgnored, conflictDetail)) Then
+                            row.Cells("Conflicts").Value = conflictDetail
                             row.Appearance.BackColor = Color.Red
                         Else
                             row.Cells("Conflicts").Value = ""
