@@ -25,7 +25,7 @@ Public Class Page3_SelectLists
 
         ' On any error this breaks into an attached debugger, then resumes at the next statement.
         ' The rest of the reset still runs and the splash is closed.
-        On Error GoTo Err_Renamed
+        On Error GoTo Err_Handler
 
         frmSplash.buttonCancel.Visible = False
         frmSplash.TopMost = True
@@ -64,7 +64,7 @@ Public Class Page3_SelectLists
 
         Exit Sub
 
-Err_Renamed:
+Err_Handler:
 
         If System.Diagnostics.Debugger.IsAttached Then
             System.Diagnostics.Debugger.Break()
@@ -87,9 +87,9 @@ Err_Renamed:
         Dim strLastName As String
         Dim strDisplayName As String
         Dim strExtension As String
-        Dim strFound As String = ""
+        Dim strObjectID As String = ""
         Dim strConflict As String = ""
-        Dim rowId As Integer = 0
+        Dim iMatchCount As Integer = 0
 
         ' A missing file shows a message and returns without touching the grid.
         If Not FileIO.FileSystem.FileExists(strPathToCUEBackupFile) Then
@@ -159,7 +159,7 @@ Err_Renamed:
                 ' A row needs an alias, an extension, a display name, and at least one of first or
                 ' last name. An entry missing any of these is silently dropped.
                 If strAlias.Length > 0 And strExtension.Length > 0 And strDisplayName.Length > 0 And (strFirstName.Length > 0 Or strLastName.Length > 0) Then
-                    bFindSubscriberByAliasOrExtension(strAlias, strExtension, strFound, rowId, strConflict)
+                    bFindSubscriberByAliasOrExtension(strAlias, strExtension, strObjectID, iMatchCount, strConflict)
                     AddUserToGrid(strAlias, strExtension, strFirstName, strLastName, strDisplayName)
                 End If
             End If
@@ -177,12 +177,12 @@ Err_Renamed:
     Private Sub AddUserToGrid(ByVal strAlias As String, ByVal strExtension As String, ByVal strFirstName As String, ByVal strLastName As String, ByVal strDisplayName As String)
 
         Dim objRow As UltraDataRow
-        Dim strFound As String = ""
-        Dim rowId As Integer
+        Dim strObjectID As String = ""
+        Dim iMatchCount As Integer
         Dim strConflict As String = ""
 
         ' Look for dups - aliases must be unique
-        On Error GoTo Err_Renamed
+        On Error GoTo Err_Handler
 
         For Each objRow In DataSourceCSV.Rows
             If objRow("alias").ToString().Equals(strAlias, StringComparison.OrdinalIgnoreCase) Then
@@ -200,7 +200,7 @@ Err_Renamed:
         objRow("displayname") = strDisplayName
         ' Conflicts is filled only when the lookup reports a match; otherwise it is left empty, so
         ' the row shows white.
-        If bFindSubscriberByAliasOrExtension(strAlias, strExtension, strFound, rowId, strConflict) Then
+        If bFindSubscriberByAliasOrExtension(strAlias, strExtension, strObjectID, iMatchCount, strConflict) Then
             objRow("Conflicts") = strConflict
         Else
             objRow("Conflicts") = ""
@@ -208,7 +208,7 @@ Err_Renamed:
 
         Exit Sub
 
-Err_Renamed:
+Err_Handler:
 
         If System.Diagnostics.Debugger.IsAttached Then
             System.Diagnostics.Debugger.Break()
@@ -219,7 +219,7 @@ Err_Renamed:
 
     Public Overrides Function bOKToProceed() As Boolean
 
-        On Error GoTo Err_Renamed
+        On Error GoTo Err_Handler
 
         Dim row As UltraGridRow
         bOKToProceed = False
@@ -234,7 +234,7 @@ Err_Renamed:
 
         Exit Function
 
-Err_Renamed:
+Err_Handler:
 
         If System.Diagnostics.Debugger.IsAttached Then
             System.Diagnostics.Debugger.Break()
@@ -346,9 +346,9 @@ Err_Renamed:
     ''' Unlike UpdateGridDisplay, each failing line shows its own message and execution continues
     ''' with the next line.
     ''' </summary>
-    Private Sub UpdateGridDisplay1()
+    Private Sub UpdateListGridDisplay()
 
-        On Error GoTo Err_Renamed
+        On Error GoTo Err_Handler
 
         System.Threading.Thread.Sleep(20)
 
@@ -401,7 +401,7 @@ Err_Renamed:
 
         Exit Sub
 
-Err_Renamed:
+Err_Handler:
 
         If System.Diagnostics.Debugger.IsAttached Then
             System.Diagnostics.Debugger.Break()
@@ -444,7 +444,7 @@ Err_Renamed:
     Private Sub AddListToGrid(ByVal strAlias As String, ByVal strExtension As String, ByVal strDisplayName As String)
 
         ' Look for dups - aliases must be unique
-        On Error GoTo Err_Renamed
+        On Error GoTo Err_Handler
 
         Dim objRow As UltraDataRow
 
@@ -462,7 +462,7 @@ Err_Renamed:
 
         Exit Sub
 
-Err_Renamed:
+Err_Handler:
 
         If System.Diagnostics.Debugger.IsAttached Then
             System.Diagnostics.Debugger.Break()

@@ -16,7 +16,7 @@ Public Class frmSearchForSubscriber
         Dim command As New OdbcCommand
         Dim sSQL As String
         Dim adapter As OdbcDataAdapter
-        Dim datatable As DataSet
+        Dim ds As DataSet
 
 
         sSQL = "SELECT Alias, FirstName, LastName, DTMFAccessID, DisplayName, ObjectID, CallHandlerObjectID" & _
@@ -76,9 +76,9 @@ Public Class frmSearchForSubscriber
             command.CommandType = CommandType.Text
             command.CommandText = sSQL
             adapter = New OdbcDataAdapter(command)
-            datatable = New DataSet
-            adapter.Fill(datatable)
-            gridSubscribers.DataSource = datatable
+            ds = New DataSet
+            adapter.Fill(ds)
+            gridSubscribers.DataSource = ds
         Catch ex As Exception
             Cursor = Cursors.Default
             buttonCancel.Enabled = True

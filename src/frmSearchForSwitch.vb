@@ -11,9 +11,9 @@ Public Class frmSearchForSwitch
 
     Private Sub LoadSwitchInfo()
 
-        'uses the frmrespool's connection to the SQL server to perform this actions
+        'uses frmRemoteLogin's connection to the server to perform this action
 
-        Dim cmdStoredProcedure As New OdbcCommand
+        Dim cmdQuery As New OdbcCommand
         Dim strQuery As String
 
         strQuery = "SELECT DisplayName, ObjectID FROM vw_mediaswitch"
@@ -23,10 +23,10 @@ Public Class frmSearchForSwitch
         buttonCancel.Enabled = False
         buttonOK.Enabled = False
         Try
-            cmdStoredProcedure.Connection = frmRemoteLogin.OdbcConnection1
-            cmdStoredProcedure.CommandType = CommandType.Text
-            cmdStoredProcedure.CommandText = strQuery
-            Dim SQLda As New Odbc.OdbcDataAdapter(cmdStoredProcedure)
+            cmdQuery.Connection = frmRemoteLogin.OdbcConnection1
+            cmdQuery.CommandType = CommandType.Text
+            cmdQuery.CommandText = strQuery
+            Dim SQLda As New Odbc.OdbcDataAdapter(cmdQuery)
             Dim ds As New DataSet()
             SQLda.Fill(ds)
 

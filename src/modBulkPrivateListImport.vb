@@ -566,8 +566,8 @@ ErrHandler:
         Dim lngIndex As Integer
         Dim lngLoopCount As Integer
         Dim strResult As String
-        Dim lngHomeSubscriberPayPhoneID As Integer = 0
-        Dim strHomeSubscriberPhoneDisplayName As String = ""
+        Dim iMatchCount As Integer = 0
+        Dim strMatchResultDescription As String = ""
 
         On Error GoTo ErrHandler
 
@@ -585,13 +585,13 @@ ErrHandler:
 
         ' The member type is not passed, so users and contacts go through the same
         ' alias-or-extension lookup.
-        If bFindSubscriberByAliasOrExtension(strMemberAlias, strMemberExtension, strMemberObjectID, lngHomeSubscriberPayPhoneID, strHomeSubscriberPhoneDisplayName) = True Then
+        If bFindSubscriberByAliasOrExtension(strMemberAlias, strMemberExtension, strMemberObjectID, iMatchCount, strMatchResultDescription) = True Then
             'found a member for the input alias or extension
             bGetMemberObjectID = True
         End If
 
         ' Logged whether or not a member was found, so the line may be blank.
-        MyLog("        " & strHomeSubscriberPhoneDisplayName, True, True, False, False, False)
+        MyLog("        " & strMatchResultDescription, True, True, False, False, False)
 
         'clean things up
 CleanUp:

@@ -18,7 +18,7 @@ Module modBulkPublicListImport
         Dim iListAliasColumn As Integer = -1
         Dim iListExtensionColumn As Integer = -1
         Dim iListNameColumn As Integer = -1
-        Dim iMemberEvaluationTextColumn As Integer
+        Dim iLastColumnIndex As Integer
 
         Dim iMemberTypeColumn As Integer = -1
         Dim iMemberAliasColumn As Integer = -1
@@ -103,7 +103,7 @@ Module modBulkPublicListImport
                             ' Each data row must have at least as many fields as the header. For
                             ' example, with six headings UBound is 5, so a five-field row (UBound
                             ' 4) is skipped, while a row with extra fields is accepted.
-                            iMemberEvaluationTextColumn = UBound(strLine)
+                            iLastColumnIndex = UBound(strLine)
 
                             ' From here on, a runtime error in a row counts that row as skipped
                             ' and jumps to the progress step, so the remaining rows still run.
@@ -111,7 +111,7 @@ Module modBulkPublicListImport
                             Do Until csvParser.EndOfData
                                 strLine = csvParser.ReadFields()
 
-                                If UBound(strLine) < iMemberEvaluationTextColumn Then
+                                If UBound(strLine) < iLastColumnIndex Then
                                     'raise error: invalid line
                                     iSkippedCount += 1
                                     If Debugger.IsAttached Then Debugger.Break()
@@ -371,26 +371,26 @@ vbaerror:
     ''' row's ObjectID is returned even when the row is not selected.
     ''' </summary>
     Private Function bIsListSelectedInGrid(ByVal strListAlias As String, ByVal strListExtension As String, ByRef strListObjectID As String) As Boolean
-        Dim aurow As Infragistics.Win.UltraWinGrid.UltraGridRow
+        Dim oRow As Infragistics.Win.UltraWinGrid.UltraGridRow
         On Error GoTo vbaerror
         bIsListSelectedInGrid = False
 
         strListObjectID = ""
         'search the list alias grid to get the list obejct ID
-        For Each aurow In Page3_SelectLists.gridLists.Rows
-            If StrComp(strListAlias, aurow.Cells("Alias").Value.ToString, vbTextCompare) = 0 Then
-                strListObjectID = aurow.Cells("ObjectID").Value.ToString
+        For Each oRow In Page3_SelectLists.gridLists.Rows
+            If StrComp(strListAlias, oRow.Cells("Alias").Value.ToString, vbTextCompare) = 0 Then
+                strListObjectID = oRow.Cells("ObjectID").Value.ToString
                 ' Only a cell value equal to Boolean True counts as selected.
-                If aurow.Cells("selected").Value.Equals(True) Then bIsListSelectedInGrid = True
+                If oRow.Cells("selected").Value.Equals(True) Then bIsListSelectedInGrid = True
                 Exit Function
             End If 'row for the alias is found
         Next
 
         'no list found: search the subscriber alias grid to get the list obejct ID
-        For Each aurow In Page2_SelectUsers.gridSubscribers.Rows
-            If strListExtension.Length > 0 AndAlso StrComp(strListExtension, aurow.Cells("DTMFAccessID").Value.ToString, vbTextCompare) = 0 Then
-                strListObjectID = aurow.Cells("ObjectID").Value.ToString
-                If aurow.Cells("selected").Value.Equals(True) Then bIsListSelectedInGrid = True
+        For Each oRow In Page2_SelectUsers.gridSubscribers.Rows
+            If strListExtension.Length > 0 AndAlso StrComp(strListExtension, oRow.Cells("DTMFAccessID").Value.ToString, vbTextCompare) = 0 Then
+                strListObjectID = oRow.Cells("ObjectID").Value.ToString
+                If oRow.Cells("selected").Value.Equals(True) Then bIsListSelectedInGrid = True
                 Exit Function
             End If 'row for the extension is found
         Next
@@ -408,11 +408,11 @@ vbaerror:
     ''' strMemberObjectID set when a match is found.
     ''' </summary>
     Private Function bGetMemberObjectID(ByVal strMemberAlias As String, ByVal strMemberExtension As String, ByVal strMemberType As String, ByRef strMemberObjectID As String) As Boolean
-        Dim q As Odbc.OdbcDataReader = Nothing
+        Dim rsDB As Odbc.OdbcDataReader = Nothing
         Dim objCmd As Odbc.OdbcCommand
-        Dim strErrorReturnValue As String = ""
+        Dim strMatchResultDescription As String = ""
         Dim strQuery As String = ""
-        Dim iReturnCounter As Integer = 0
+        Dim iMatchCount As Integer = 0
 
         On Error GoTo vbaerror
         bGetMemberObjectID = False
@@ -427,11 +427,11 @@ vbaerror:
         End If
 
         If StrComp(strMemberType, "USER", vbTextCompare) = 0 Then
-            If bFindSubscriberByAliasOrExtension(strMemberAlias, strMemberExtension, strMemberObjectID, iReturnCounter, strErrorReturnValue) Then
+            If bFindSubscriberByAliasOrExtension(strMemberAlias, strMemberExtension, strMemberObjectID, iMatchCount, strMatchResultDescription) Then
                 bGetMemberObjectID = True
             End If
             ' The message from the subscriber search is logged whether or not it succeeded.
-            MyLog("    " & strErrorReturnValue, True, True, False, False, False)
+            MyLog("    " & strMatchResultDescription, True, True, False, False, False)
             Exit Function
         Else
             'contact searching...
@@ -447,15 +447,15 @@ vbaerror:
                 'execute qery and get results
                 objCmd.CommandText = strQuery
 
-                q = objCmd.ExecuteReader()
-                If q.HasRows Then
-                    q.Read()
-                    strMemberObjectID = q("ObjectID").ToString()
-                    MyLog("        Member contact found by alias:" & q("Alias").ToString, True, True, False, False, False)
+                rsDB = objCmd.ExecuteReader()
+                If rsDB.HasRows Then
+                    rsDB.Read()
+                    strMemberObjectID = rsDB("ObjectID").ToString()
+                    MyLog("        Member contact found by alias:" & rsDB("Alias").ToString, True, True, False, False, False)
 
                     ' When several contacts match, the first row returned is used and a warning is
                     ' logged.
-                    If q.Read Then
+                    If rsDB.Read Then
                         'error condtion: more than one member match by alias
                         If Debugger.IsAttached Then Debugger.Break()
                         MyLog("(warning) more than one member match found by alias for:" & strMemberType & ", alias=" & strMemberAlias & _
@@ -465,7 +465,7 @@ vbaerror:
                     GoTo vbaexit
                 Else
                     'sql 2k5 does not allow you to close a reader with pending data
-                    q.Close()
+                    rsDB.Close()
                     objCmd.Dispose()
                 End If
             End If
@@ -483,16 +483,16 @@ vbaerror:
                 objCmd.CommandText = strQuery
                 objCmd.Parameters.Add("DTMFAccessID", Odbc.OdbcType.VarChar).Value = strMemberExtension
 
-                q = objCmd.ExecuteReader()
-                If q.HasRows Then
+                rsDB = objCmd.ExecuteReader()
+                If rsDB.HasRows Then
                     'member contact found by extension: grab object ID and exit
-                    q.Read()
-                    strMemberObjectID = q("ObjectID").ToString()
-                    MyLog("        Member contact found by extension:" & q("Alias").ToString & ", x" & strMemberExtension, True, True, False, False, False)
+                    rsDB.Read()
+                    strMemberObjectID = rsDB("ObjectID").ToString()
+                    MyLog("        Member contact found by extension:" & rsDB("Alias").ToString & ", x" & strMemberExtension, True, True, False, False, False)
 
                     bGetMemberObjectID = True
 
-                    If q.Read Then
+                    If rsDB.Read Then
                         'error condtion: more than one member match by extension
                         If Debugger.IsAttached Then Debugger.Break()
                         MyLog("(warning) more than one member match found by extension for:" & strMemberType & ", alias=" & strMemberAlias & _
@@ -507,11 +507,11 @@ vbaerror:
             MyLog("        Member contact not found by alias or extension:" & strMemberAlias & ", x" & strMemberExtension, True, True, False, False, False)
         End If
 
-' q is still Nothing when no query ran. Errors from closing or disposing are suppressed here.
+' rsDB is still Nothing when no query ran. Errors from closing or disposing are suppressed here.
 vbaexit:
 
         On Error Resume Next
-        q.Close()
+        rsDB.Close()
         objCmd.Dispose()
 
         Exit Function
