@@ -372,7 +372,7 @@ ERR_HANDLER:
         Dim strExtension As String
 
         strConflicts = ""
-        If StrComp(e.Cell.Column.Key.ToString, "NewAlias") = 0 Then
+        If StrComp(e.Cell.Column.Key, "NewAlias") = 0 Then
             If Not (modDBFunctions.bIsValidAlias(e.Cell.Text, True)) Then
                 e.Cell.Value = ""
             Else
@@ -397,7 +397,7 @@ ERR_HANDLER:
                     e.Cell.Row.Appearance.BackColor = Color.White
                 End If
             End If
-        ElseIf StrComp(e.Cell.Column.Key.ToString, "NewDTMFAccessID") = 0 Then
+        ElseIf StrComp(e.Cell.Column.Key, "NewDTMFAccessID") = 0 Then
             If Not (modDBFunctions.bIsValidExtension(e.Cell.Text, 0)) Then
                 e.Cell.Value = ""
             Else
@@ -432,11 +432,11 @@ ERR_HANDLER:
     ''' </summary>
     Private Sub gridSubscribers_BeforeCellActivate(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.CancelableCellEventArgs) Handles gridSubscribers.BeforeCellActivate
 
-        If StrComp(e.Cell.Column.Key.ToString, "NewAlias") = 0 Then
+        If StrComp(e.Cell.Column.Key, "NewAlias") = 0 Then
 
-        ElseIf StrComp(e.Cell.Column.Key.ToString, "NewDTMFAccessID") = 0 Then
+        ElseIf StrComp(e.Cell.Column.Key, "NewDTMFAccessID") = 0 Then
 
-        ElseIf StrComp(e.Cell.Column.Key.ToString, "Selected") = 0 Then
+        ElseIf StrComp(e.Cell.Column.Key, "Selected") = 0 Then
 
         Else
             e.Cancel = True
@@ -911,7 +911,7 @@ ERR_HANDLER:
                             row.Cells(1).Value = newAlias.Trim
                         End If
                         If Not String.IsNullOrEmpty(newExtension) Then
-                            row.Cells(5).Value = CType(newExtension.Trim, String)
+                            row.Cells(5).Value = newExtension.Trim
                         End If
                         ' Like the cell-edit handler, an empty new value falls back to the
                         ' row's new value, else its original, for the lookup.

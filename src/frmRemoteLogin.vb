@@ -31,7 +31,7 @@ Public Class frmRemoteLogin
             e.Result = e.Argument 'the login fields as they were when OK was clicked
         Catch excep As OdbcException 'Connection failed, report error to the user
             errmsg = "Connection To Remote Server Failed: " & _
-            excep.Message.ToString & vbCrLf & _
+            excep.Message & vbCrLf & _
             "Review the help file for details on configuring the server for remote database connections."
             ' Only the first ODBC error's native code picks an extra hint; other codes get just
             ' the generic text.
@@ -101,9 +101,7 @@ Public Class frmRemoteLogin
             Return
         End If
 
-        Dim connectionStr As String
-        connectionStr = "Driver=IBM INFORMIX ODBC DRIVER;Host=" & txtServerName.Text & ";Server=ciscounity;Service=" & txtPort.Text & ";Protocol=onsoctcp;Database=UnityDirDb;UID=" & txtUserName.Text & ";PWD=" & txtPassword.Text & ";DB_LOCALE=en_us.utf8;CLIENT_LOCALE=en_us.utf8"
-        OdbcConnection1.ConnectionString = connectionStr
+        OdbcConnection1.ConnectionString = "Driver=IBM INFORMIX ODBC DRIVER;Host=" & txtServerName.Text & ";Server=ciscounity;Service=" & txtPort.Text & ";Protocol=onsoctcp;Database=UnityDirDb;UID=" & txtUserName.Text & ";PWD=" & txtPassword.Text & ";DB_LOCALE=en_us.utf8;CLIENT_LOCALE=en_us.utf8"
 
         ' Stays disabled until RunWorkerCompleted, so a second click cannot start another attempt
         ' meanwhile.

@@ -77,7 +77,7 @@ Public Class frmSearchForCOS
             buttonFind.Enabled = True
             buttonOK.Enabled = True
             If Debugger.IsAttached Then Debugger.Break()
-            MsgBox("Error in find routine in buttonFind_click :" & ex.Message.ToString)
+            MsgBox("Error in find routine in buttonFind_click :" & ex.Message)
             Exit Sub
         End Try
 
@@ -103,7 +103,7 @@ Public Class frmSearchForCOS
                 gridCOS.DisplayLayout.Bands(0).SortedColumns.Add(gridCOS.DisplayLayout.Bands(0).Columns("DisplayName"), False, False)
             Catch ex As Exception
                 Cursor = System.Windows.Forms.Cursors.Default
-                MsgBox("Error updating grid column formats:" & ex.Message.ToString)
+                MsgBox("Error updating grid column formats:" & ex.Message)
             End Try
         End If
         Cursor = System.Windows.Forms.Cursors.Default

@@ -76,7 +76,7 @@ Public Class frmSearchForDL
             buttonFind.Enabled = True
             buttonOK.Enabled = True
             If Debugger.IsAttached Then Debugger.Break()
-            MsgBox("Error in find routine in buttonFind_click :" & ex.Message.ToString)
+            MsgBox("Error in find routine in buttonFind_click :" & ex.Message)
             Exit Sub
         End Try
         ' With no rows, the column formatting and sort are skipped.
@@ -110,7 +110,7 @@ Public Class frmSearchForDL
         Catch exceptNew
             If Debugger.IsAttached Then Debugger.Break()
             Me.Cursor = Cursors.Default
-            MsgBox("Error updating grid column formats:" & exceptNew.Message.ToString)
+            MsgBox("Error updating grid column formats:" & exceptNew.Message)
             buttonCancel.Enabled = True
             buttonFind.Enabled = True
             buttonOK.Enabled = True

@@ -55,7 +55,7 @@ Public Class frmSearchForPartition
             buttonFind.Enabled = True
             buttonOK.Enabled = True
             If Debugger.IsAttached Then Debugger.Break()
-            MsgBox("Error in find routine in buttonFind_click :" & ex.Message.ToString)
+            MsgBox("Error in find routine in buttonFind_click :" & ex.Message)
             Exit Sub
         End Try
 
@@ -78,7 +78,7 @@ Public Class frmSearchForPartition
         Catch ex As Exception
             If Debugger.IsAttached Then Debugger.Break()
             Cursor = Cursors.Default
-            MsgBox("Error updating grid column formats:" & ex.Message.ToString)
+            MsgBox("Error updating grid column formats:" & ex.Message)
         End Try
         Cursor = Cursors.Default
         buttonCancel.Enabled = True

@@ -84,7 +84,7 @@ Public Class frmSearchForSubscriber
             buttonCancel.Enabled = True
             buttonFind.Enabled = True
             buttonOK.Enabled = True
-            MsgBox("Error in find routine in buttonFind_click :" & ex.Message.ToString)
+            MsgBox("Error in find routine in buttonFind_click :" & ex.Message)
             Exit Sub
         End Try
         If gridSubscribers.Rows.Count < 1 Then
@@ -137,7 +137,7 @@ Public Class frmSearchForSubscriber
         Catch ex As Exception
             If Debugger.IsAttached Then Debugger.Break()
             Cursor = Cursors.Default
-            MsgBox("Error updating grid column formats:" & ex.Message.ToString)
+            MsgBox("Error updating grid column formats:" & ex.Message)
         End Try
 
         Cursor = Cursors.Default

@@ -36,7 +36,7 @@ Public Class frmSearchForSwitch
             buttonCancel.Enabled = True
             buttonOK.Enabled = True
             If Debugger.IsAttached Then Debugger.Break()
-            MsgBox("Error in find routine in LoadSwitchInfo :" + ex.Message.ToString)
+            MsgBox("Error in find routine in LoadSwitchInfo :" + ex.Message)
             Exit Sub
         End Try
         ' On an empty result the buttons are re-enabled, so OK then reports that no switch is
@@ -60,7 +60,7 @@ Public Class frmSearchForSwitch
         Catch ex As Exception
             If Debugger.IsAttached Then Debugger.Break()
             Me.Cursor = Cursors.Default
-            MsgBox("Error updating grid column formats:" + ex.Message.ToString)
+            MsgBox("Error updating grid column formats:" + ex.Message)
         End Try
         Me.Cursor = Cursors.Default
         buttonCancel.Enabled = True

@@ -130,12 +130,12 @@ EH:
                 ' The value is bound, not spliced into the text, so quotes doubled by the caller
                 ' are undone to keep them from being stored twice.
                 strTemp = Replace(strValue.ToString, "''", "'") 'in case they did thier own safequery
-                Dim pNVar As New OdbcParameter(strParamName.ToString, OdbcType.NVarChar)
+                Dim pNVar As New OdbcParameter(strParamName, OdbcType.NVarChar)
                 pNVar.Value = strTemp
                 procParams.Add(pNVar)
                 ' The ::lvarchar cast is applied to the bound value in Informix so the procedure
                 ' receives it as lvarchar.
-                strCommand = strCommand & strParamName.ToString & "=?::lvarchar,"
+                strCommand = strCommand & strParamName & "=?::lvarchar,"
             Case OdbcType.Bit
                 ' With Option Strict Off the string converts to Boolean: "True" or a nonzero
                 ' number gives 1, and "False" or "0" gives 0. The value is written as a literal
@@ -160,10 +160,10 @@ EH:
             Case Else
                 strTemp = Replace(strValue.ToString, "''", "'")
                 If Len(strValue) > 0 Then
-                    Dim pVar As New OdbcParameter(strParamName.ToString, OdbcType.VarChar)
+                    Dim pVar As New OdbcParameter(strParamName, OdbcType.VarChar)
                     pVar.Value = strTemp
                     procParams.Add(pVar)
-                    strCommand = strCommand & strParamName.ToString & "=?,"
+                    strCommand = strCommand & strParamName & "=?,"
                 End If
         End Select
         On Error GoTo 0
@@ -204,7 +204,6 @@ EH:
 
         Dim rsDB As OdbcDataReader
         Dim rscommand As New OdbcCommand
-        Dim strPassedParams As String
         Dim strErrMsg As String
         Dim hasRows As Boolean
         Dim bRet As Boolean = False
@@ -295,9 +294,7 @@ EH:
     Private Function CallStoredProc_NoRet(ByVal strExecuteString As String) As Boolean
 
         Dim rscommand As New OdbcCommand
-        Dim strPassedParams As String
         Dim strErrMsg As String
-        Dim hasRows As Boolean
         On Error GoTo EH
         CallStoredProc_NoRet = False
         If Len(strExecuteString) = 0 Then

@@ -28,8 +28,7 @@ Module modMDBSettings
                 End If
             End If
 
-            Dim stringToTry As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & My.Application.Info.DirectoryPath & "\settings.mdb"
-            oSettingsMDBConnection.ConnectionString = stringToTry
+            oSettingsMDBConnection.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & My.Application.Info.DirectoryPath & "\settings.mdb"
 
             Try
                 oSettingsMDBConnection.Open()
@@ -120,7 +119,7 @@ L0:
         myOleDbCommand.Parameters.AddWithValue("Port", lPort)
         myOleDbCommand.Parameters.AddWithValue("LastConnectTime", FormatDateTime(Date.Now, DateFormat.GeneralDate))
         myOleDbCommand.Parameters.AddWithValue("ServerName", strServerName)
-        myOleDbCommand.Parameters.AddWithValue("WindowsLoginName", Environment.UserName.ToString)
+        myOleDbCommand.Parameters.AddWithValue("WindowsLoginName", Environment.UserName)
 
         lRowsAffected = myOleDbCommand.ExecuteNonQuery
         myOleDbCommand.Dispose()
@@ -132,7 +131,7 @@ L0:
             myOleDbCommand.CommandType = System.Data.CommandType.Text
             myOleDbCommand.CommandText = "INSERT INTO Servers (WindowsLoginName, LoginName, PWHash, ServerName, Port, LastConnectTime) VALUES (?,?,?,?,?,?)"
             'note when handling differnt types of parameters the position and the parameter type must match to achieve a successful write
-            myOleDbCommand.Parameters.AddWithValue("WindowsLoginName", Environment.UserName.ToString)
+            myOleDbCommand.Parameters.AddWithValue("WindowsLoginName", Environment.UserName)
             myOleDbCommand.Parameters.AddWithValue("LoginName", strLoginName)
             myOleDbCommand.Parameters.AddWithValue("PWHash", myTripleDES.Encrypt(strPassword))
             myOleDbCommand.Parameters.AddWithValue("ServerName", strServerName)
@@ -174,7 +173,7 @@ L0:
         myOleDbCommand.CommandType = System.Data.CommandType.Text
         myOleDbCommand.CommandText = "SELECT * FROM Servers WHERE ServerName=? AND WindowsLoginName=?"
         myOleDbCommand.Parameters.AddWithValue("ServerName", strServerName)
-        myOleDbCommand.Parameters.AddWithValue("WindowsLoginName", Environment.UserName.ToString)
+        myOleDbCommand.Parameters.AddWithValue("WindowsLoginName", Environment.UserName)
         Try
             myOleDbDataReader = myOleDbCommand.ExecuteReader
         Catch ex As Exception
@@ -204,7 +203,7 @@ L0:
         myOleDbCommand.Connection = oSettingsMDBConnection
         myOleDbCommand.CommandType = System.Data.CommandType.Text
         myOleDbCommand.CommandText = "SELECT ServerName FROM Servers WHERE WindowsLoginName=? ORDER BY LastConnectTime DESC"
-        myOleDbCommand.Parameters.AddWithValue("WindowsLoginName", Environment.UserName.ToString)
+        myOleDbCommand.Parameters.AddWithValue("WindowsLoginName", Environment.UserName)
         Try
             myOleDbDataReader = myOleDbCommand.ExecuteReader
         Catch ex As Exception
